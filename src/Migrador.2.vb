@@ -211,11 +211,6 @@ Partial Public Class Migrador
 
             Dim adapter As DbDataAdapter = myProvider.CreateDataAdapter
 
-            '''''''''''''''''''''''''''''''''''''
-            ' Build an instance of the Command
-            '''''''''''''''''''''''''''''''''''''
-            myCommand = myProvider.CreateCommand
-
             '''''''''''''''''''''''''''''''''''''''
             ' Build an instance of the DataSet
             '''''''''''''''''''''''''''''''''''''''
@@ -240,7 +235,7 @@ Partial Public Class Migrador
         Catch ex As Exception
             Throw ex
         Finally
-
+            myCommand.Parameters.Clear()
         End Try
 
     End Sub

@@ -146,6 +146,7 @@ Partial Public Class Migrador
             Me.DSMigrador.Merge(New DBF(txtCarpeta.Text).GetProductos())
             Me.DSMigrador.Merge(New DBF(txtCarpeta.Text).GetProductosPrecios())
             Me.DSMigrador.Merge(New DBF(txtCarpeta.Text).GetProductosMarcasRubros())
+            Me.DSMigrador.Merge(New DBF(txtCarpeta.Text).GetProductosProveedores())
 
 
             Me.DSMigrador.Merge(New DBF(txtCarpeta.Text).GetProvincias())

@@ -3,7 +3,7 @@
 ''' <summary>
 ''' Contesta los dialogos modales que abre el formulario (MessageBox, InputBox, la carpeta): un Timer
 ''' de WinForms busca el formulario modal abierto en Application.OpenForms, escribe el texto de la
-''' respuesta si lo hay y pulsa el boton del resultado pedido. Guarda el texto de cada dialogo.
+''' respuesta si lo hay y pulsa el boton del resultado pedido. Guarda los textos de cada dialogo.
 ''' </summary>
 Friend Class Dialogos
     Implements IDisposable
@@ -25,11 +25,13 @@ Friend Class Dialogos
 
     Private Sub reloj_Tick(sender As Object, e As EventArgs) Handles reloj.Tick
         Dim dialogo As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
-        If dialogo Is Nothing OrElse respuestas.Count = 0 Then Return
-        Dim respuesta = respuestas.Dequeue()
+        If dialogo Is Nothing Then Return
+        ' Un dialogo sin respuesta pedida se cancela, para que la prueba no quede esperando.
+        Dim respuesta = If(respuestas.Count > 0, respuestas.Dequeue(), New KeyValuePair(Of DialogResult, String)(DialogResult.Cancel, Nothing))
         Dim controles = Todos(dialogo).ToList()
         Dim campos = dialogo.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Where(Function(c) c.FieldType Is GetType(String))
-        Textos.Add(String.Join(vbLf, campos.Select(Function(c) CStr(c.GetValue(dialogo))).Concat(controles.OfType(Of TextBox)().Select(Function(t) t.Text))))
+        Dim lineas = campos.Select(Function(c) CStr(c.GetValue(dialogo))).Concat(controles.OfType(Of TextBox)().Select(Function(t) t.Text))
+        Textos.Add(String.Join(vbLf, lineas.Where(Function(t) Not String.IsNullOrWhiteSpace(t))))
         If respuesta.Value IsNot Nothing Then controles.OfType(Of TextBox)().First().Text = respuesta.Value
         Dim boton As Button = controles.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = respuesta.Key)
         If boton IsNot Nothing Then boton.PerformClick() Else dialogo.DialogResult = respuesta.Key

@@ -36,11 +36,26 @@ Friend Class ServidorSql
         End Using
     End Sub
 
-    ''' <summary>Apunta el formulario a este servidor con Conexion SQL, como lo hace el usuario.</summary>
-    Public Sub Conectar(formulario As Migrador, dialogos As Dialogos)
-        dialogos.Responder(DialogResult.OK, Cadena)
-        formulario.cmdSql.PerformClick()
-    End Sub
+    ''' <summary>
+    ''' Como el usuario: abre el programa, lo apunta a este servidor con Conexion SQL, carga la
+    ''' carpeta, elige la solapa y pulsa Migrar datos. Contesta los dialogos con las respuestas y
+    ''' devuelve sus textos; el ultimo dialogo, el aviso final, se acepta.
+    ''' </summary>
+    Public Function Migrar(carpeta As CarpetaVfp, solapa As Func(Of Migrador, TabPage), ParamArray respuestas As DialogResult()) As List(Of String)
+        Using f As New Migrador(), d As New Dialogos()
+            f.Show()
+            d.Responder(DialogResult.OK, Cadena)
+            f.cmdSql.PerformClick()
+            f.txtCarpeta.Text = carpeta.Ruta
+            f.btnCargarInfo.PerformClick()
+            f.tbcPrincipal.SelectedTab = solapa(f)
+            For Each respuesta As DialogResult In respuestas.Concat({DialogResult.OK})
+                d.Responder(respuesta)
+            Next
+            f.btnMigrarDatos.PerformClick()
+            Return d.Textos.Skip(1).ToList()
+        End Using
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         proceso.Kill()

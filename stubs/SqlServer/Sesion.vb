@@ -27,7 +27,7 @@ Friend Class Sesion
         Try
             Do
                 Dim tipo As Byte
-                Dim reiniciar As Boolean
+                Dim reiniciar As Boolean = False
                 Dim mensaje As Byte() = LeerMensaje(tipo, reiniciar)
                 If mensaje Is Nothing Then Exit Do
                 If reiniciar Then Deshacer()

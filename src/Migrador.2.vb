@@ -91,6 +91,8 @@ Partial Public Class Migrador
                 MigrarProductosProveedores()
             ElseIf tbcPrincipal.SelectedTab Is tbpListaPrecios Then
                 MigrarListaPrecios()
+            ElseIf tbcPrincipal.SelectedTab Is tbpTransportes Then
+                MigrarTransportes()
             End If
 
         Catch ex As Exception
@@ -157,6 +159,7 @@ Partial Public Class Migrador
             Me.DSMigrador.Merge(New DBF(txtCarpeta.Text).GetProveedores())
             Me.DSMigrador.Merge(New DBF(txtCarpeta.Text).GetListaPrecios())
             Me.DSMigrador.Merge(New DBF(txtCarpeta.Text).GetTiposClientes())
+            Me.DSMigrador.Merge(New DBF(txtCarpeta.Text).GetTransportes())
 
             dgvMarcas.DataSource = Me.DSMigrador.Tables("Marcas")
             dgvRubros.DataSource = Me.DSMigrador.Tables("Rubros")
@@ -167,6 +170,7 @@ Partial Public Class Migrador
             dgvProveedores.DataSource = Me.DSMigrador.Tables("Proveedores")
             dgvProductosProveedores.DataSource = Me.DSMigrador.Tables("ProductosProveedores")
             dgvListaPrecios.DataSource = Me.DSMigrador.Tables("ListaPrecios")
+            dgvTransportes.DataSource = Me.DSMigrador.Tables("Transportes")
 
             tssRegistrosMarcas.Text = (dgvMarcas.RowCount - 1).ToString & " Registros"
             tssRegistrosRubros.Text = (dgvRubros.RowCount - 1).ToString & " Registros"

@@ -192,7 +192,7 @@ Partial Public Class Migrador
                                 myFechaCambio = Date.Now
                             End If
 
-                            sqlCodigoProducto = String.Format("SELECT COUNT(*) as registros from ProductosSucursalesPrecios WHERE IdProducto = @IdProducto and idsucursal = {0} and idlistaprecios = {1}", 0, myIdListaPrecios)
+                            sqlCodigoProducto = String.Format("SELECT COUNT(*) as registros from ProductosSucursalesPrecios WHERE IdProducto = @IdProducto and idsucursal = {0} and idlistaprecios = {1}", idx, myIdListaPrecios)
                             Sq = New SqlCommand(sqlCodigoProducto, CType(myConnection, SqlConnection))
                             Sq.Parameters.AddWithValue("@IdProducto", myIdProducto)
                             drSql = Sq.ExecuteReader

@@ -165,8 +165,8 @@ Partial Public Class Migrador
             SqlCommand = Nothing
             If Not Ok Then
                 sSql = TiposClientes_I(CInt(Fila!TIPOCOMERCIO.ToString), Fila!DESCRI.ToString.Trim)
+                Execute(sSql, CommandType.Text)
             End If
-            Execute(sSql, CommandType.Text)
         Next
 
         For Each Fila As DataRow In DSMigrador.Tables("Zonas").Rows

@@ -40,6 +40,8 @@ Partial Class Migrador
         Me.dgvLocalidades = New System.Windows.Forms.DataGridView()
         Me.tbpVendedores = New System.Windows.Forms.TabPage()
         Me.dgvVendedores = New System.Windows.Forms.DataGridView()
+        Me.tbpTransportes = New System.Windows.Forms.TabPage()
+        Me.dgvTransportes = New System.Windows.Forms.DataGridView()
         Me.tbpClientes = New System.Windows.Forms.TabPage()
         Me.stsEstadoClientes = New System.Windows.Forms.StatusStrip()
         Me.tssInfoClientes = New System.Windows.Forms.ToolStripStatusLabel()
@@ -112,6 +114,8 @@ Partial Class Migrador
         CType(Me.dgvLocalidades, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.tbpVendedores.SuspendLayout()
         CType(Me.dgvVendedores, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.tbpTransportes.SuspendLayout()
+        CType(Me.dgvTransportes, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.tbpClientes.SuspendLayout()
         Me.stsEstadoClientes.SuspendLayout()
         CType(Me.dgvClientes, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -140,6 +144,7 @@ Partial Class Migrador
         Me.tbcPrincipal.Controls.Add(Me.tbpProveedores)
         Me.tbcPrincipal.Controls.Add(Me.tbpSeteos)
         Me.tbcPrincipal.Controls.Add(Me.tbpProductosProveedores)
+        Me.tbcPrincipal.Controls.Add(Me.tbpTransportes)
         Me.tbcPrincipal.Location = New System.Drawing.Point(14, 42)
         Me.tbcPrincipal.Name = "tbcPrincipal"
         Me.tbcPrincipal.SelectedIndex = 0
@@ -411,6 +416,26 @@ Partial Class Migrador
         Me.dgvVendedores.ReadOnly = True
         Me.dgvVendedores.Size = New System.Drawing.Size(725, 492)
         Me.dgvVendedores.TabIndex = 5
+        '
+        'tbpTransportes
+        '
+        Me.tbpTransportes.Controls.Add(Me.dgvTransportes)
+        Me.tbpTransportes.Location = New System.Drawing.Point(4, 22)
+        Me.tbpTransportes.Name = "tbpTransportes"
+        Me.tbpTransportes.Size = New System.Drawing.Size(725, 492)
+        Me.tbpTransportes.TabIndex = 16
+        Me.tbpTransportes.Text = "Transportes"
+        Me.tbpTransportes.UseVisualStyleBackColor = True
+        '
+        'dgvTransportes
+        '
+        Me.dgvTransportes.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.dgvTransportes.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.dgvTransportes.Location = New System.Drawing.Point(0, 0)
+        Me.dgvTransportes.Name = "dgvTransportes"
+        Me.dgvTransportes.ReadOnly = True
+        Me.dgvTransportes.Size = New System.Drawing.Size(725, 492)
+        Me.dgvTransportes.TabIndex = 5
         '
         'tbpClientes
         '
@@ -881,6 +906,8 @@ Partial Class Migrador
         CType(Me.dgvLocalidades, System.ComponentModel.ISupportInitialize).EndInit()
         Me.tbpVendedores.ResumeLayout(False)
         CType(Me.dgvVendedores, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.tbpTransportes.ResumeLayout(False)
+        CType(Me.dgvTransportes, System.ComponentModel.ISupportInitialize).EndInit()
         Me.tbpClientes.ResumeLayout(False)
         Me.tbpClientes.PerformLayout()
         Me.stsEstadoClientes.ResumeLayout(False)

@@ -63,6 +63,8 @@ Partial Public Class Migrador
     Friend WithEvents dgvProductosProveedores As System.Windows.Forms.DataGridView
     Friend WithEvents tbpVendedores As System.Windows.Forms.TabPage
     Friend WithEvents dgvVendedores As System.Windows.Forms.DataGridView
+    Friend WithEvents tbpTransportes As System.Windows.Forms.TabPage
+    Friend WithEvents dgvTransportes As System.Windows.Forms.DataGridView
     Friend WithEvents tbpListaPrecios As System.Windows.Forms.TabPage
     Friend WithEvents dgvListaPrecios As System.Windows.Forms.DataGridView
 

@@ -17,6 +17,7 @@ Public Class CargaTests
                 Assert.Equal(solapa.Item3 & " Registros", solapa.Item2.Items(2).Text)
             Next
             Assert.Equal(2, CType(f.dgvVendedores.DataSource, DataTable).Rows.Count)
+            Assert.Equal(2, CType(f.dgvTransportes.DataSource, DataTable).Rows.Count)
             Assert.Equal({"Marca Dos", "Cliente Uno"}, {f.dgvMarcas.Rows(1).Cells("VALOR").Value.ToString.Trim, f.dgvClientes.Rows(0).Cells("NOMBRE").Value.ToString.Trim})
             Assert.Equal("Comercio Uno", f.DSMigrador.Tables("Clientes").Rows(0)("NOMBRECOMERCIAL").ToString.Trim)
             Assert.Equal("02/01/2026 10:20:30", f.DSMigrador.Tables("ProductosPrecios").Rows(0)("ULTIMO_CAMBIO"))

@@ -23,11 +23,11 @@ Friend Module Datos
         c.Tabla("zonas", "CODZON C 4, DESCRI C 30", {"N", "Norte"}, {"S", "Sur"})
         c.Tabla("rubrocomercial", "TIPOCOMERCIO N 3 0, DESCRI C 30", {1, "Almacen"}, {2, "Kiosco"})
         c.Tabla("clientes", "CODCLI N 6 0, NOMBRE C 60, NOMBRECOMERCIAL C 60, DIRECC C 60, CODLOC N 5 0, TELEFO C 30, E_MAIL C 60, CELULAR C 30, CUIT C 13, CODIVA N 3 0, CODVEN C 4, LIMCRE N 12 2, CODBRU N 3 0, LISTPRE1 N 3 0, CODZON C 4",
-                {101, "Cliente Uno", "Comercio Uno", "Calle 1", 1, "4444", "uno@correo.com", "1511", "20-1234567-8", 111, "5", 1000, 0, 1, "N"},
-                {102, "Cliente Dos", "Comercio Dos", "Calle 2", 9, "5555", "dos@correo.com", "1522", "30-7654321-0", 113, "", 0, 3, 0, "X"})
+                {101, "Cliente Uno", "Comercio Uno", "Calle 1", 1, "4444", "uno@correo.com", "1511", "20-12345678-8", 111, "5", 1000, 0, 1, "N"},
+                {102, "Cliente Dos", "Comercio Dos", "Calle 2", 9, "5555", "dos@correo.com", "1522", "30-76543210-0", 113, "", 0, 3, 0, "X"})
         c.Tabla("proveedo", "CODPRO N 6 0, NOMBRE C 60, DOMICI C 60, CODLOC N 5 0, CUIT C 13, TELEFO C 30, CELULAR C 30, E_MAIL C 60, CODIVA N 3 0, RAZONSOCIAL C 60",
-                {10, "Proveedor Uno", "Av 1", 1, "20-1111111-1", "111", "1511", "p1@correo.com", 111, "Proveedor Uno SA"},
-                {11, "Proveedor Dos", "Av 2", 7, "20-2222222-2", "222", "1522", "p2@correo.com", 119, "Proveedor Dos SRL"})
+                {10, "Proveedor Uno", "Av 1", 1, "20-11111111-1", "111", "1511", "p1@correo.com", 111, "Proveedor Uno SA"},
+                {11, "Proveedor Dos", "Av 2", 7, "20-22222222-2", "222", "1522", "p2@correo.com", 119, "Proveedor Dos SRL"})
         c.Tabla("lista_nombre", "CODLISTA N 3 0, DESCRI C 50, FECGEN D", {1, "Lista General", #1/1/2026#}, {2, "Mayorista", #2/1/2026#})
         c.Tabla("AR006", "NOM_TRA C 40, DOM_TRA C 40, CP_TRA N 5 0, TE_TRA C 20", {"Trans Uno", "Ruta 1", 1900, "111"}, {"Trans Dos", "Ruta 2", 0, "222"})
         Return c

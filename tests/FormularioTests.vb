@@ -7,7 +7,7 @@ Public Class FormularioTests
             Application.DoEvents()
             Assert.EndsWith(" - Version: " & GetType(Migrador).Assembly.GetName().Version.ToString, f.Text)
             Assert.False(Application.OpenForms.OfType(Of SplashScreen1)().Any(Function(s) s.Visible))
-            Assert.Equal(10, f.tbcPrincipal.TabPages.Count)
+            Assert.Equal(11, f.tbcPrincipal.TabPages.Count)
         End Using
     End Sub
 

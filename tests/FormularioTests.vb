@@ -1,13 +1,14 @@
 Public Class FormularioTests
 
     <Fact>
-    Public Sub AlAbrirMuestraLaVersionYCierraLaPresentacion()
+    Public Sub AlAbrirMuestraLaVersionCierraLaPresentacionYFijaLosFormatos()
         Using f As New Migrador()
             f.Show()
             Application.DoEvents()
             Assert.EndsWith(" - Version: " & GetType(Migrador).Assembly.GetName().Version.ToString, f.Text)
             Assert.False(Application.OpenForms.OfType(Of SplashScreen1)().Any(Function(s) s.Visible))
             Assert.Equal(11, f.tbcPrincipal.TabPages.Count)
+            Assert.Equal({".", "dd/MM/yyyy"}, {Threading.Thread.CurrentThread.CurrentCulture.NumberFormat.NumberDecimalSeparator, Threading.Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortDatePattern})
         End Using
     End Sub
 

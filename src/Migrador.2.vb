@@ -405,10 +405,9 @@ Partial Public Class Migrador
 
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
                     mensaje = MessageBox.Show(ex.Message & vbCr & "---------------------------------" & vbCr & strSQl & " sigue?", Me.Text, MessageBoxButtons.YesNo)
+                    intNumeroDeError = intNumeroDeError + 1
                     If mensaje = Windows.Forms.DialogResult.No Then
                         Exit For
-                    Else
-                        intNumeroDeError = intNumeroDeError + 1
                     End If
                 End If
 

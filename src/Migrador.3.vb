@@ -62,8 +62,8 @@ Partial Public Class Migrador
                 sw.WriteLine(ex.Message)
                 sw.Close()
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
-                    If MessageBox.Show(ex.Message & vbCr & "---------------------------------" & vbCr & sqlIdRubro + " sigue?", Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
                     RegistrosRubro = RegistrosRubro + 1
+                    If MessageBox.Show(ex.Message & vbCr & "---------------------------------" & vbCr & sqlIdRubro + " sigue?", Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
                 End If
             End Try
         Next linea
@@ -220,8 +220,8 @@ Partial Public Class Migrador
                 sw.WriteLine(ex.Message)
                 sw.Close()
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
-                    If MessageBox.Show(ex.Message & Environment.NewLine & Environment.NewLine & "¿Desea continuar?" & Environment.NewLine & Environment.NewLine & "---------------------------------" & vbCr & sqlCodigoProducto, Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
                     RegistrosProductos = RegistrosProductos + 1
+                    If MessageBox.Show(ex.Message & Environment.NewLine & Environment.NewLine & "¿Desea continuar?" & Environment.NewLine & Environment.NewLine & "---------------------------------" & vbCr & sqlCodigoProducto, Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
                 End If
             End Try
         Next linea
@@ -294,8 +294,8 @@ Partial Public Class Migrador
                 sw.WriteLine(ex.Message)
                 sw.Close()
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
-                    If MessageBox.Show(ex.Message & vbCr & "---------------------------------" & vbCr & sql + " sigue?", Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
                     RegistrosMigrar = RegistrosMigrar + 1
+                    If MessageBox.Show(ex.Message & vbCr & "---------------------------------" & vbCr & sql + " sigue?", Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
                 End If
             End Try
         Next linea
@@ -367,8 +367,8 @@ Partial Public Class Migrador
                 sw.WriteLine(ex.Message)
                 sw.Close()
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
-                    If MessageBox.Show(ex.Message & vbCr & "---------------------------------" & vbCr & sql + " sigue?", Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
                     RegistrosProductos = RegistrosProductos + 1
+                    If MessageBox.Show(ex.Message & vbCr & "---------------------------------" & vbCr & sql + " sigue?", Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
                 End If
             End Try
         Next linea
@@ -474,8 +474,8 @@ Partial Public Class Migrador
                 sw.WriteLine(ex.Message)
                 sw.Close()
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
-                    If MessageBox.Show(ex.Message & vbCr & "---------------------------------" & vbCr & sql + " sigue?", Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
                     RegistrosProductos = RegistrosProductos + 1
+                    If MessageBox.Show(ex.Message & vbCr & "---------------------------------" & vbCr & sql + " sigue?", Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
                 End If
             End Try
         Next linea

@@ -66,11 +66,11 @@ Partial Public Class Migrador
 
                 'Si hubo error
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
+                    conError += 1
                     If Not MessageBox.Show(ex.Message & Chr(13) & "---------------------------------" & Chr(13) & sSql & " sigue?", Text, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then
                     Else
                         Exit For
                     End If
-                    conError += 1
                 End If
             End Try
         Next
@@ -358,11 +358,11 @@ Partial Public Class Migrador
 
                 'Si hubo error
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
+                    conError += 1
                     If Not MessageBox.Show(aMessage & Chr(13) & "---------------------------------" & Chr(13) & sSql & " sigue?", Text, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then
                     Else
                         Exit For
                     End If
-                    conError += 1
                 End If
             End Try
         Next

@@ -137,12 +137,11 @@ Partial Public Class Migrador
                 file.Close()
 
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
+                    cantidad_erroneos = cantidad_erroneos + 1
                     If MessageBox.Show(ex.Message & _
                                       vbCr & "---------------------------------" & vbCr & codigo & " sigue?", _
                                       Me.Text, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then
                         Exit For
-                    Else
-                        cantidad_erroneos = cantidad_erroneos + 1
                     End If
                 End If
             End Try
@@ -250,12 +249,11 @@ Partial Public Class Migrador
                 file.Close()
 
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
+                    cantidad_erroneos = cantidad_erroneos + 1
                     If MessageBox.Show(ex.Message & _
                                        vbCr & "---------------------------------" & vbCr & codigo & " sigue?", _
                                        Me.Text, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then
                         Exit For
-                    Else
-                        cantidad_erroneos = cantidad_erroneos + 1
                     End If
                 End If
             End Try

@@ -5,6 +5,7 @@
 Friend Module Datos
 
     Public Const CamposMarcas As String = "CODDET N 5 0, VALOR C 40"
+    Public Const CamposClientes As String = "CODCLI N 6 0, NOMBRE C 60, NOMBRECOMERCIAL C 60, DIRECC C 60, CODLOC N 5 0, TELEFO C 30, E_MAIL C 60, CELULAR C 30, CUIT C 13, CODIVA N 3 0, CODVEN C 4, LIMCRE N 12 2, CODBRU N 3 0, LISTPRE1 N 3 0, CODZON C 4"
 
     Public Function Ejemplo() As CarpetaVfp
         Dim c As New CarpetaVfp()
@@ -22,7 +23,7 @@ Friend Module Datos
                 {5, "Juan Vendedor", True, 2.5, 77, 1234.5678, 0.25, #5/6/2020#}, {6, "Ana Vendedora", False, Nothing, 78, 0, 1.5, Nothing})
         c.Tabla("zonas", "CODZON C 4, DESCRI C 30", {"N", "Norte"}, {"S", "Sur"})
         c.Tabla("rubrocomercial", "TIPOCOMERCIO N 3 0, DESCRI C 30", {1, "Almacen"}, {2, "Kiosco"})
-        c.Tabla("clientes", "CODCLI N 6 0, NOMBRE C 60, NOMBRECOMERCIAL C 60, DIRECC C 60, CODLOC N 5 0, TELEFO C 30, E_MAIL C 60, CELULAR C 30, CUIT C 13, CODIVA N 3 0, CODVEN C 4, LIMCRE N 12 2, CODBRU N 3 0, LISTPRE1 N 3 0, CODZON C 4",
+        c.Tabla("clientes", CamposClientes,
                 {101, "Cliente Uno", "Comercio Uno", "Calle 1", 1, "4444", "uno@correo.com", "1511", "20-12345678-8", 111, "5", 1000, 0, 1, "N"},
                 {102, "Cliente Dos", "Comercio Dos", "Calle 2", 9, "5555", "dos@correo.com", "1522", "30-76543210-0", 113, "", 0, 3, 0, "X"})
         c.Tabla("proveedo", "CODPRO N 6 0, NOMBRE C 60, DOMICI C 60, CODLOC N 5 0, CUIT C 13, TELEFO C 30, CELULAR C 30, E_MAIL C 60, CODIVA N 3 0, RAZONSOCIAL C 60",

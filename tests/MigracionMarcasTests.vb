@@ -17,14 +17,15 @@ Public Class MigracionMarcasTests
     End Sub
 
     <Fact>
-    Public Sub UnaFilaQueFallaQuedaEnElLogYNoDetieneLaMigracionConLasAnteriores()
+    Public Sub UnaFilaQueFallaQuedaEnElLogYNoDetieneLaMigracionYPideConfirmarLasAnteriores()
         Dim carpeta As CarpetaVfp = CarpetaConFilaMala()
         File.Delete("Migrador_Log.txt")
         Using s As New ServidorSql()
-            Dim textos = s.Migrar(carpeta, Function(f) f.tbpMarcas, DialogResult.No)
+            Dim textos = s.Migrar(carpeta, Function(f) f.tbpMarcas, DialogResult.No, DialogResult.No)
             Assert.EndsWith(" sigue?", textos(0))
             Assert.Contains("""X""", textos(0))
-            Assert.Equal({"1|Uno"}, Marcas(s))
+            Assert.Equal({"No se migraron 1 Marcas. Confirma la actualizacion ?", "No se grabaron los registros"}, textos.Skip(1))
+            Assert.Empty(Marcas(s))
             Assert.Contains("""X""", File.ReadAllText("Migrador_Log.txt"))
         End Using
     End Sub

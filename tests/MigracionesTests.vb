@@ -121,6 +121,29 @@ Public Class MigracionesTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' La primera fila de la tabla falla: No a "sigue?" detiene la migracion, la fila cuenta entre las no
+    ''' migradas y se pide confirmar lo anterior (Productos, sin transaccion, lo informa).
+    ''' </summary>
+    <Theory>
+    <InlineData("tbpRubros", "stock_agrupa", "CODAGR C 5, NOMBRE C 40", "X|Malo")>
+    <InlineData("tbpProductos", "stock", "CODSTO C 15, DESCRI C 60, COSTO N 12 2, PUCALCULADO N 12 2", "A'1|Arroz|10|15")>
+    <InlineData("tbpLocalidades", "localida", "CODLOC N 5 0, CODPOS C 5, NUMPRO N 3 0, NOMLOC C 40", "1|X|1|Mala")>
+    <InlineData("tbpVendedores", "vended", "CODVEN C 4, NOMBRE C 40", "X|Malo")>
+    <InlineData("tbpClientes", "clientes", Datos.CamposClientes, "101|Uno|Uno|Calle 1|1|4444|uno@correo.com|1511|20-12345678-8|111|5|1000|0|1|N'")>
+    <InlineData("tbpProveedores", "proveedo", "CODPRO C 6, NOMBRE C 60", "X|Malo")>
+    <InlineData("tbpProductosProveedores", "AR001", "COD_ARTI C 15, DES0_ARTI C 40, FUAC_ARTI D, PCOA_ARTI N 12 2, ULP_ARTI C 6, CAP_ARTI C 20", "A1|Arroz|2026-03-04|9.5|X|PA1")>
+    <InlineData("tbpListaPrecios", "lista_nombre", "CODLISTA C 3, DESCRI C 50", "X|Mala")>
+    <InlineData("tbpTransportes", "AR006", "NOM_TRA C 40, CP_TRA C 5", "Mala|X")>
+    Public Sub NoAUnaFilaQueFallaDetieneLaMigracionYLaCuenta(solapa As String, tabla As String, campos As String, filaMala As String)
+        Dim carpeta As CarpetaVfp = Datos.Ejemplo()
+        carpeta.Tabla(tabla, campos, New Object()() {filaMala.Split("|"c)})
+        Using s As New ServidorSql()
+            Dim textos = s.Migrar(carpeta, Function(f) CType(f.tbcPrincipal.TabPages(solapa), TabPage), DialogResult.No, DialogResult.No)
+            Assert.StartsWith("No se migraron 1 ", textos(1))
+        End Using
+    End Sub
+
     Private Shared Function Filas(s As ServidorSql, consulta As String) As IEnumerable(Of String)
         Return s.Consultar(consulta).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) v.ToString.Trim)))
     End Function

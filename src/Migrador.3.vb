@@ -98,6 +98,7 @@ Partial Public Class Migrador
 
 
         Dim myExisteID As Boolean
+        Dim myExistePrecio As Boolean
         Dim myPrecioCosto As Decimal
         Dim myPrecioFinal As Decimal
 
@@ -197,12 +198,12 @@ Partial Public Class Migrador
                             Sq.Parameters.AddWithValue("@IdProducto", myIdProducto)
                             drSql = Sq.ExecuteReader
                             drSql.Read()
-                            myExisteID = CBool(drSql.GetValue(0) = 1)
+                            myExistePrecio = CBool(drSql.GetValue(0) = 1)
                             drSql.Close()
                             drSql = Nothing
                             Sq = Nothing
 
-                            If myExisteID = False Then
+                            If myExistePrecio = False Then
                                 sqlCodigoProducto = ProductosSucursalesPrecios_I(myIdProducto, idx, myIdListaPrecios, myPrecioFinal, myFechaCambio, "Admin")
                             Else
                                 sqlCodigoProducto = ProductosSucursalesPrecios_U(myIdProducto, idx, myIdListaPrecios, myPrecioFinal, myFechaCambio, "Admin")

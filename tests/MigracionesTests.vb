@@ -105,17 +105,20 @@ Public Class MigracionesTests
         Dim carpeta As CarpetaVfp = Datos.Ejemplo()
         Using s As New ServidorSql()
             s.Ejecutar("INSERT INTO Sucursales (IdSucursal, Descripcion) VALUES (1, 'Central')")
+            s.Ejecutar("INSERT INTO Sucursales (IdSucursal, Descripcion) VALUES (2, 'Norte')")
             s.Migrar(carpeta, Function(f) f.tbpProductos)
             s.Migrar(carpeta, Function(f) f.tbpClientes)
             carpeta.Tabla("stock", "CODSTO C 15, DESCRI C 60, COSTO N 12 2, PUCALCULADO N 12 2", {"A1", "Arroz largo", 11, 17}, {"B2", "Bebida cola", 20, 30})
-            carpeta.Tabla("listap_venta", "CODLISTA N 3 0, CODSTO C 15, PU N 12 2, CODMON N 2 0, ULTIMO_CAMBIO T", {1, "A1", 17, 1, #2/2/2026#}, {1, "B2", 30, 1, #3/4/2026#})
-            carpeta.Tabla("clientes", "CODCLI N 6 0, NOMBRE C 60, NOMBRECOMERCIAL C 60, DIRECC C 60, CODLOC N 5 0, TELEFO C 30, E_MAIL C 60, CELULAR C 30, CUIT C 13, CODIVA N 3 0, CODVEN C 4, LIMCRE N 12 2, CODBRU N 3 0, LISTPRE1 N 3 0, CODZON C 4",
+            carpeta.Tabla("listap_venta", "CODLISTA N 3 0, CODSTO C 15, PU N 12 2, CODMON N 2 0, ULTIMO_CAMBIO T", {1, "A1", 17, 1, #2/2/2026#}, {3, "A1", 18, 1, #2/2/2026#}, {1, "B2", 30, 1, #3/4/2026#})
+            carpeta.Tabla("clientes", Datos.CamposClientes,
                           {101, "Cliente Uno Nuevo", "Comercio Nuevo", "Calle 9", 2, "4444", "uno@correo.com", "1511", "20-12345678-8", 112, "6", 500, 0, 1, "S"})
 
             Assert.Equal({"2 Productos fueron migrados con exito!!!!"}, s.Migrar(carpeta, Function(f) f.tbpProductos).Select(Function(t) t.Trim))
             Assert.Equal({"1 Clientes fueron migrados con exito!!!!"}, s.Migrar(carpeta, Function(f) f.tbpClientes))
-            Assert.Equal({"A1|Arroz largo|11|17", "B2|Bebida cola|20|30"},
-                         Filas(s, "SELECT p.IdProducto, p.Descripcion, s.PrecioCosto, r.Precio FROM Productos p JOIN ProductosSucursales s ON s.IdProducto = p.IdProducto JOIN ProductosSucursalesPrecios r ON r.IdProducto = p.IdProducto AND r.IdListaPrecios = 1 ORDER BY p.IdProducto"))
+            ' La lista 3, nueva para A1, no cambia lo que se decide para A1 en la sucursal 2.
+            Assert.Equal({"A1|1|Arroz largo|11|17", "A1|2|Arroz largo|11|17", "B2|1|Bebida cola|20|30", "B2|2|Bebida cola|20|30"},
+                         Filas(s, "SELECT p.IdProducto, s.IdSucursal, p.Descripcion, s.PrecioCosto, r.Precio FROM Productos p JOIN ProductosSucursales s ON s.IdProducto = p.IdProducto JOIN ProductosSucursalesPrecios r ON r.IdProducto = p.IdProducto AND r.IdSucursal = s.IdSucursal AND r.IdListaPrecios = 1 ORDER BY p.IdProducto, s.IdSucursal"))
+            Assert.Equal({"1|18", "2|18"}, Filas(s, "SELECT IdSucursal, Precio FROM ProductosSucursalesPrecios WHERE IdListaPrecios = 3 ORDER BY IdSucursal"))
             Assert.Equal({"101|Cliente Uno Nuevo|Comercio Nuevo|5000|3|6|Sur|500"},
                          Filas(s, "SELECT IdCliente, Nombre, NombreComercial, IdLocalidad, IdTipoDoc, NroDocEmpleado, IdZonaGeografica, LimiteCredito FROM Clientes WHERE IdCliente = 101"))
         End Using

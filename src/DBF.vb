@@ -284,14 +284,14 @@ Public Class DBF
     End Function
 
     ''' <summary>
-    ''' Overload taking only the path; it calls the API and returns whatever the buffer holds
-    ''' afterwards.
+    ''' Overload taking only the path; it calls the API and returns what the buffer holds afterwards,
+    ''' or the path itself when the API fails (no such file, as with a name given without .DBF).
     ''' </summary>
     Private Function GetShortPathName(fullName As String) As String
         ' 260 characters is MAX_PATH, the usual Windows path limit; the same size is passed as the
         ' buffer length.
         Dim shortNameBuffer As New StringBuilder(260)
-        GetShortPathName(fullName, shortNameBuffer, 260)
+        If GetShortPathName(fullName, shortNameBuffer, 260) = 0 Then Return fullName
         Return shortNameBuffer.ToString()
     End Function
 End Class

@@ -72,6 +72,7 @@ Partial Public Class Migrador
 
     Private Sub btnMigrarDatos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMigrarDatos.Click
         Try
+            btnMigrarDatos.Enabled = False
 
             If tbcPrincipal.SelectedTab Is tbpMarcas Then
                 MigrarMarcas()
@@ -101,6 +102,7 @@ Partial Public Class Migrador
             End If
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
+            btnMigrarDatos.Enabled = True
             myConnection.Close()
         End Try
     End Sub
@@ -379,10 +381,10 @@ Partial Public Class Migrador
                     Command = Nothing
 
 
-                    If IsNumeric(Strings.Left(objRow("VALOR").Trim.Replace("'", "´"), 3)) Then
-                        sDescripcion = Strings.Left(objRow("VALOR").Trim.Replace("'", "´").ToString.Substring(3).Trim, 60)
+                    If IsNumeric(Strings.Left(objRow("VALOR").ToString.Trim.Replace("'", "´"), 3)) Then
+                        sDescripcion = Strings.Left(Strings.Mid(objRow("VALOR").ToString.Trim.Replace("'", "´").ToString, 4).Trim, 60)
                     Else
-                        sDescripcion = Strings.Left((objRow("VALOR").Trim.Replace("'", "´")), 60).Trim
+                        sDescripcion = Strings.Left((objRow("VALOR").ToString.Trim.Replace("'", "´")), 60).Trim
                     End If
 
                     If Not bolExisteRegistro Then

@@ -49,9 +49,9 @@ Partial Public Class Migrador
                     Sq = Nothing
 
                     If myExisteID = False Then
-                        sqlIdRubro = Rubros_I(IdRubro, Strings.Left(linea.Item("NOMBRE").Trim().Replace("'", "´"), 60), "", 0, Decimal.Zero)
+                        sqlIdRubro = Rubros_I(IdRubro, Strings.Left(linea.Item("NOMBRE").ToString.Trim().Replace("'", "´"), 60), "", 0, Decimal.Zero)
                     Else
-                        sqlIdRubro = Rubros_U(IdRubro, Strings.Left(linea.Item("NOMBRE").Trim().Replace("'", "´"), 60))
+                        sqlIdRubro = Rubros_U(IdRubro, Strings.Left(linea.Item("NOMBRE").ToString.Trim().Replace("'", "´"), 60))
                     End If
                     Execute(sqlIdRubro, CommandType.Text)
                 End If
@@ -159,13 +159,13 @@ Partial Public Class Migrador
                     Next
                     If myExisteID = False Then
                         sqlCodigoProducto = Productos_I(myIdProducto,
-                                                Strings.Left(linea.Item("DESCRI").Trim.Replace("'", "´"), 60),
+                                                Strings.Left(linea.Item("DESCRI").ToString.Trim.Replace("'", "´"), 60),
                                                 Decimal.Zero, "", myIdMarca, 0, myIdRubro, myIdProveedor, 0, "IVA", 21, Decimal.Zero,
                                                 True, True, False, False, "", False, False, "", False, False, True, True, 1, False, False, False, "", "", "", "", 0, True, myStockInicialSet, Decimal.Zero, 0, "", "", True, False, False, False, "")
                     Else
                         sqlCodigoProducto = Productos_U(myIdProducto,
                                                 myIdMarca,
-                                                myIdRubro, Strings.Left(linea.Item("DESCRI").Trim.Replace("'", "´"), 60))
+                                                myIdRubro, Strings.Left(linea.Item("DESCRI").ToString.Trim.Replace("'", "´"), 60))
                     End If
                     Execute(sqlCodigoProducto, CommandType.Text)
                     myPrecioCosto = Decimal.Round(linea.Item("COSTO"), 2)
@@ -424,6 +424,7 @@ Partial Public Class Migrador
                     Id = CInt(Strings.Left(linea.Item("CODPOS").ToString.Trim, 15))
                     If Id = 0 Then Id = 9999
                     If Id = 9999 Then
+                        myExisteID = False
                         IdProvincia = "SF"
                         Nombre = "A definir"
                     Else
@@ -457,7 +458,7 @@ Partial Public Class Migrador
                             End Select
                         End If
 
-                        Nombre = Strings.Left(linea.Item("NOMLOC").Trim().Replace("'", "´"), 60)
+                        Nombre = Strings.Left(linea.Item("NOMLOC").ToString.Trim().Replace("'", "´"), 60)
                         If Nombre = "" Or Id = 0 Then Nombre = "A definir"
                     End If
 

@@ -53,7 +53,7 @@ Partial Public Class Migrador
                     reader = Nothing
                     SqlCommand = Nothing
                     If Not Ok Then
-                        sSql = Empleados_I("COD", CStr(codVen), Strings.Left(Fila!NOMBRE.Trim.Replace("'", "´"), 60), "", "", True, False, "")
+                        sSql = Empleados_I("COD", CStr(codVen), Strings.Left(Fila!NOMBRE.ToString.Trim.Replace("'", "´"), 60), "", "", True, False, "")
                     End If
                     Execute(sSql, CommandType.Text)
                 End If
@@ -313,7 +313,7 @@ Partial Public Class Migrador
                     End If
 
                     If Not Ok Then
-                        sSql = Clientes_I(Int64.Parse(Fila!CODCLI.ToString), Int64.Parse(Fila!CODCLI.ToString), Strings.Left(Fila!NOMBRE.Trim.Replace("'", "´"), 100), Strings.Left(Fila!NOMBRECOMERCIAL.Trim.Replace("'", "´"), 100), Strings.Left(Fila!DIRECC.ToString.Trim.Replace("'", "´"), 100), codLoc, Strings.Left(Fila!TELEFO.ToString.Trim.Replace("'", "´"), 100), Date.Today, 0, Strings.Left(Fila!E_MAIL.ToString.Trim.Replace("'", "´"), 100), sEmail, "", "", "", "", codLoc, Date.Today, Date.Today, 0.0, 0, 1, IdTipoDoc, Strings.Left(Fila!CUIT.ToString.Trim.Replace("-", ""), 13), "COD", CodVen, "", IdCategoria, codZon, listaPrecios, 0, 0D, 0D, True, "", ControlId, 0, "", False, False, False, 0, 0, 0.0, 0.0, 0, 0, "", "", "", 0, codBruto)
+                        sSql = Clientes_I(Int64.Parse(Fila!CODCLI.ToString), Int64.Parse(Fila!CODCLI.ToString), Strings.Left(Fila!NOMBRE.ToString.Trim.Replace("'", "´"), 100), Strings.Left(Fila!NOMBRECOMERCIAL.ToString.Trim.Replace("'", "´"), 100), Strings.Left(Fila!DIRECC.ToString.Trim.Replace("'", "´"), 100), codLoc, Strings.Left(Fila!TELEFO.ToString.Trim.Replace("'", "´"), 100), Date.Today, 0, Strings.Left(Fila!E_MAIL.ToString.Trim.Replace("'", "´"), 100), sEmail, "", "", "", "", codLoc, Date.Today, Date.Today, 0.0, 0, 1, IdTipoDoc, Strings.Left(Fila!CUIT.ToString.Trim.Replace("-", ""), 13), "COD", CodVen, "", IdCategoria, codZon, listaPrecios, 0, 0D, 0D, True, "", ControlId, 0, "", False, False, False, 0, 0, 0.0, 0.0, 0, 0, "", "", "", 0, codBruto)
                     Else
                         sSql = Clientes_U(
                             Int64.Parse(Fila!CODCLI.ToString), Int64.Parse(Fila!CODCLI.ToString),
@@ -334,7 +334,7 @@ Partial Public Class Migrador
                             0,
                             1,
                             IdTipoDoc,
-                            Strings.Left(Fila!CUIT.Trim.Replace("-", ""), 13),
+                            Strings.Left(Fila!CUIT.ToString.Trim.Replace("-", ""), 13),
                             "COD", CodVen, "",
                             IdCategoria, codZon,
                             listaPrecios, 0, 0D, 0D, True, "", ControlId, 0, "", False, False, False, 0, 0, 0.0, 0.0, 0, 0, "", "", "", 0, codBruto)

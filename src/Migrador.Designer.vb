@@ -22,9 +22,9 @@ Partial Class Migrador
         Me.dgvRubros = New System.Windows.Forms.DataGridView()
         Me.tbpListaPrecios = New System.Windows.Forms.TabPage()
         Me.stsEstadoListaPrecios = New System.Windows.Forms.StatusStrip()
-        Me.ToolStripStatusLabel1 = New System.Windows.Forms.ToolStripStatusLabel()
-        Me.ToolStripProgressBar1 = New System.Windows.Forms.ToolStripProgressBar()
-        Me.tssRegistroListaPrecios = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.tssInfoListaPrecios = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.tspBarraListaPrecios = New System.Windows.Forms.ToolStripProgressBar()
+        Me.tssRegistrosListaPrecios = New System.Windows.Forms.ToolStripStatusLabel()
         Me.dgvListaPrecios = New System.Windows.Forms.DataGridView()
         Me.tbpProductos = New System.Windows.Forms.TabPage()
         Me.stsEstadoProductos = New System.Windows.Forms.StatusStrip()
@@ -60,7 +60,7 @@ Partial Class Migrador
         Me.lblDRparaCosto = New System.Windows.Forms.Label()
         Me.mtbDRparaCosto = New System.Windows.Forms.MaskedTextBox()
         Me.tbpProductosProveedores = New System.Windows.Forms.TabPage()
-        Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
+        Me.stsEstadoProductosProveedores = New System.Windows.Forms.StatusStrip()
         Me.tssInfoProductosProveedores = New System.Windows.Forms.ToolStripStatusLabel()
         Me.tspBarraProductosProveedores = New System.Windows.Forms.ToolStripProgressBar()
         Me.tssRegistrosProductosProveedores = New System.Windows.Forms.ToolStripStatusLabel()
@@ -124,7 +124,7 @@ Partial Class Migrador
         CType(Me.dgvProveedores, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.tbpSeteos.SuspendLayout()
         Me.tbpProductosProveedores.SuspendLayout()
-        Me.StatusStrip1.SuspendLayout()
+        Me.stsEstadoProductosProveedores.SuspendLayout()
         CType(Me.dgvProductosProveedores, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DSMigrador, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -262,31 +262,31 @@ Partial Class Migrador
         '
         'stsEstadoListaPrecios
         '
-        Me.stsEstadoListaPrecios.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripStatusLabel1, Me.ToolStripProgressBar1, Me.tssRegistroListaPrecios})
+        Me.stsEstadoListaPrecios.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tssInfoListaPrecios, Me.tspBarraListaPrecios, Me.tssRegistrosListaPrecios})
         Me.stsEstadoListaPrecios.Location = New System.Drawing.Point(0, 470)
         Me.stsEstadoListaPrecios.Name = "stsEstadoListaPrecios"
         Me.stsEstadoListaPrecios.Size = New System.Drawing.Size(725, 22)
         Me.stsEstadoListaPrecios.TabIndex = 11
         Me.stsEstadoListaPrecios.Text = "statusStrip1"
         '
-        'ToolStripStatusLabel1
+        'tssInfoListaPrecios
         '
-        Me.ToolStripStatusLabel1.Name = "ToolStripStatusLabel1"
-        Me.ToolStripStatusLabel1.Size = New System.Drawing.Size(646, 17)
-        Me.ToolStripStatusLabel1.Spring = True
+        Me.tssInfoListaPrecios.Name = "tssInfoListaPrecios"
+        Me.tssInfoListaPrecios.Size = New System.Drawing.Size(646, 17)
+        Me.tssInfoListaPrecios.Spring = True
         '
-        'ToolStripProgressBar1
+        'tspBarraListaPrecios
         '
-        Me.ToolStripProgressBar1.Name = "ToolStripProgressBar1"
-        Me.ToolStripProgressBar1.Size = New System.Drawing.Size(100, 16)
-        Me.ToolStripProgressBar1.Style = System.Windows.Forms.ProgressBarStyle.Continuous
-        Me.ToolStripProgressBar1.Visible = False
+        Me.tspBarraListaPrecios.Name = "tspBarraListaPrecios"
+        Me.tspBarraListaPrecios.Size = New System.Drawing.Size(100, 16)
+        Me.tspBarraListaPrecios.Style = System.Windows.Forms.ProgressBarStyle.Continuous
+        Me.tspBarraListaPrecios.Visible = False
         '
-        'tssRegistroListaPrecios
+        'tssRegistrosListaPrecios
         '
-        Me.tssRegistroListaPrecios.Name = "tssRegistroListaPrecios"
-        Me.tssRegistroListaPrecios.Size = New System.Drawing.Size(64, 17)
-        Me.tssRegistroListaPrecios.Text = "0 Registros"
+        Me.tssRegistrosListaPrecios.Name = "tssRegistrosListaPrecios"
+        Me.tssRegistrosListaPrecios.Size = New System.Drawing.Size(64, 17)
+        Me.tssRegistrosListaPrecios.Text = "0 Registros"
         '
         'dgvListaPrecios
         '
@@ -586,7 +586,7 @@ Partial Class Migrador
         '
         'tbpProductosProveedores
         '
-        Me.tbpProductosProveedores.Controls.Add(Me.StatusStrip1)
+        Me.tbpProductosProveedores.Controls.Add(Me.stsEstadoProductosProveedores)
         Me.tbpProductosProveedores.Controls.Add(Me.dgvProductosProveedores)
         Me.tbpProductosProveedores.Location = New System.Drawing.Point(4, 22)
         Me.tbpProductosProveedores.Name = "tbpProductosProveedores"
@@ -595,14 +595,14 @@ Partial Class Migrador
         Me.tbpProductosProveedores.Text = "Productos Proveedores"
         Me.tbpProductosProveedores.UseVisualStyleBackColor = True
         '
-        'StatusStrip1
+        'stsEstadoProductosProveedores
         '
-        Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tssInfoProductosProveedores, Me.tspBarraProductosProveedores, Me.tssRegistrosProductosProveedores})
-        Me.StatusStrip1.Location = New System.Drawing.Point(0, 470)
-        Me.StatusStrip1.Name = "StatusStrip1"
-        Me.StatusStrip1.Size = New System.Drawing.Size(725, 22)
-        Me.StatusStrip1.TabIndex = 12
-        Me.StatusStrip1.Text = "statusStrip1"
+        Me.stsEstadoProductosProveedores.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tssInfoProductosProveedores, Me.tspBarraProductosProveedores, Me.tssRegistrosProductosProveedores})
+        Me.stsEstadoProductosProveedores.Location = New System.Drawing.Point(0, 470)
+        Me.stsEstadoProductosProveedores.Name = "stsEstadoProductosProveedores"
+        Me.stsEstadoProductosProveedores.Size = New System.Drawing.Size(725, 22)
+        Me.stsEstadoProductosProveedores.TabIndex = 12
+        Me.stsEstadoProductosProveedores.Text = "statusStrip1"
         '
         'tssInfoProductosProveedores
         '
@@ -922,8 +922,8 @@ Partial Class Migrador
         Me.tbpSeteos.PerformLayout()
         Me.tbpProductosProveedores.ResumeLayout(False)
         Me.tbpProductosProveedores.PerformLayout()
-        Me.StatusStrip1.ResumeLayout(False)
-        Me.StatusStrip1.PerformLayout()
+        Me.stsEstadoProductosProveedores.ResumeLayout(False)
+        Me.stsEstadoProductosProveedores.PerformLayout()
         CType(Me.dgvProductosProveedores, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.DSMigrador, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)

@@ -29,14 +29,14 @@ Partial Public Class Migrador
     Protected Friend WithEvents tssInfoProveedores As System.Windows.Forms.ToolStripStatusLabel
     Protected Friend WithEvents tspBarraProveedores As System.Windows.Forms.ToolStripProgressBar
     Protected WithEvents tssRegistrosProveedores As System.Windows.Forms.ToolStripStatusLabel
-    Protected Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Protected Friend WithEvents stsEstadoProductosProveedores As System.Windows.Forms.StatusStrip
     Protected Friend WithEvents tssInfoProductosProveedores As System.Windows.Forms.ToolStripStatusLabel
     Protected Friend WithEvents tspBarraProductosProveedores As System.Windows.Forms.ToolStripProgressBar
     Protected WithEvents tssRegistrosProductosProveedores As System.Windows.Forms.ToolStripStatusLabel
     Protected Friend WithEvents stsEstadoListaPrecios As System.Windows.Forms.StatusStrip
-    Protected Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
-    Protected Friend WithEvents ToolStripProgressBar1 As System.Windows.Forms.ToolStripProgressBar
-    Protected WithEvents tssRegistroListaPrecios As System.Windows.Forms.ToolStripStatusLabel
+    Protected Friend WithEvents tssInfoListaPrecios As System.Windows.Forms.ToolStripStatusLabel
+    Protected Friend WithEvents tspBarraListaPrecios As System.Windows.Forms.ToolStripProgressBar
+    Protected WithEvents tssRegistrosListaPrecios As System.Windows.Forms.ToolStripStatusLabel
 
     Private Sub Migrador_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -183,7 +183,7 @@ Partial Public Class Migrador
             tssRegistrosProductosProveedores.Text = (dgvProductosProveedores.RowCount - 1).ToString & " Registros"
 
 
-            tssRegistroListaPrecios.Text = (dgvListaPrecios.RowCount - 1).ToString & " Registros"
+            tssRegistrosListaPrecios.Text = (dgvListaPrecios.RowCount - 1).ToString & " Registros"
 
 
         Catch ex As Exception

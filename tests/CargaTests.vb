@@ -11,7 +11,7 @@ Public Class CargaTests
             Dim solapas = {Tuple.Create(f.dgvMarcas, f.stsEstadoMarcas, 2), Tuple.Create(f.dgvRubros, f.stsEstadoRubros, 2),
                            Tuple.Create(f.dgvProductos, f.stsEstadoProductos, 2), Tuple.Create(f.dgvLocalidades, f.stsEstadoLocalidades, 3),
                            Tuple.Create(f.dgvClientes, f.stsEstadoClientes, 2), Tuple.Create(f.dgvProveedores, f.stsEstadoProveedores, 2),
-                           Tuple.Create(f.dgvProductosProveedores, f.StatusStrip1, 2), Tuple.Create(f.dgvListaPrecios, f.stsEstadoListaPrecios, 2)}
+                           Tuple.Create(f.dgvProductosProveedores, f.stsEstadoProductosProveedores, 2), Tuple.Create(f.dgvListaPrecios, f.stsEstadoListaPrecios, 2)}
             For Each solapa In solapas
                 Assert.Equal(solapa.Item3, CType(solapa.Item1.DataSource, DataTable).Rows.Count)
                 Assert.Equal(solapa.Item3 & " Registros", solapa.Item2.Items(2).Text)

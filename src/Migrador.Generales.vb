@@ -44,21 +44,21 @@ Partial Public Class Migrador
         Me.Text = Me.Text & " - Version: " & My.Application.Info.Version.ToString
 
 
-        Dim nfi2 As NumberFormatInfo
+        Dim nfi As NumberFormatInfo
         Dim ci As CultureInfo
         ci = CType(System.Globalization.CultureInfo.CurrentCulture.Clone(), CultureInfo)
 
-        nfi2 = New System.Globalization.CultureInfo(System.Globalization.CultureInfo.CurrentCulture.ToString(), False).NumberFormat
+        nfi = New System.Globalization.CultureInfo(System.Globalization.CultureInfo.CurrentCulture.ToString(), False).NumberFormat
 
 
-        nfi2.NumberDecimalSeparator = "."
-        nfi2.NumberGroupSeparator = ","
-        nfi2.NumberDecimalDigits = 2
-        nfi2.CurrencyDecimalDigits = 2
-        nfi2.CurrencyDecimalSeparator = "."
-        nfi2.CurrencyGroupSeparator = ","
+        nfi.NumberDecimalSeparator = "."
+        nfi.NumberGroupSeparator = ","
+        nfi.NumberDecimalDigits = 2
+        nfi.CurrencyDecimalDigits = 2
+        nfi.CurrencyDecimalSeparator = "."
+        nfi.CurrencyGroupSeparator = ","
 
-        ci.NumberFormat = nfi2
+        ci.NumberFormat = nfi
         ci.DateTimeFormat.DateSeparator = "/"
         ci.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy"
         ci.DateTimeFormat.ShortTimePattern = "HH:mm:ss"
@@ -216,13 +216,6 @@ Partial Public Class Migrador
                 myConnection.Open()
             End If
 
-            Dim adapter As DbDataAdapter = myProvider.CreateDataAdapter
-
-            '''''''''''''''''''''''''''''''''''''''
-            ' Build an instance of the DataSet
-            '''''''''''''''''''''''''''''''''''''''
-            Dim ds As New DataSet
-
             '''''''''''''''''''''''''''''''''''''''
             ' Set some properties manually
             '''''''''''''''''''''''''''''''''''''''
@@ -236,8 +229,7 @@ Partial Public Class Migrador
             ''''''''''''''''''''''''''''''''
             ' Execute the command
             ''''''''''''''''''''''''''''''''
-            Dim rowsAffected As Integer = myCommand.ExecuteNonQuery()
-            Dim affectedText As String = ""
+            myCommand.ExecuteNonQuery()
 
         Catch ex As Exception
             Throw ex
@@ -397,13 +389,13 @@ Partial Public Class Migrador
 
                 End If
             Catch ex As Exception
-                Dim sw1 As System.IO.StreamWriter
+                Dim sw As System.IO.StreamWriter
 
-                sw1 = My.Computer.FileSystem.OpenTextFileWriter("Migrador_Log.txt", True)
-                sw1.WriteLine(strSQl)
-                sw1.WriteLine(ex.Message)
+                sw = My.Computer.FileSystem.OpenTextFileWriter("Migrador_Log.txt", True)
+                sw.WriteLine(strSQl)
+                sw.WriteLine(ex.Message)
 
-                sw1.Close()
+                sw.Close()
 
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
                     mensaje = MessageBox.Show(ex.Message & vbCr & "---------------------------------" & vbCr & strSQl & " sigue?", Me.Text, MessageBoxButtons.YesNo)

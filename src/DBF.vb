@@ -52,11 +52,9 @@ Public Class DBF
     ''' Brands come from stock_valoragr and are returned as table "Marcas".
     ''' </summary>
     Public Function GetMarcas() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "stock_valoragr.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
-            _oleDBCommand.CommandText = String.Format("SELECT * FROM stock_valoragr")
+            _oleDBCommand.CommandText = "SELECT * FROM stock_valoragr"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)
@@ -69,11 +67,9 @@ Public Class DBF
     ''' Categories come from stock_agrupa and are returned as table "Rubros".
     ''' </summary>
     Public Function GetRubros() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "stock_agrupa.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
-            _oleDBCommand.CommandText = String.Format("SELECT * FROM stock_agrupa")
+            _oleDBCommand.CommandText = "SELECT * FROM stock_agrupa"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)
@@ -83,13 +79,11 @@ Public Class DBF
     End Function
 
     Public Function GetProductos() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "stock.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
             ' Only these four columns are read; the casts make COSTO and PUCALCULADO arrive as
             ' Double, whatever numeric type they have in the file.
-            _oleDBCommand.CommandText = String.Format("SELECT CODSTO, DESCRI, cast(COSTO as double) AS COSTO, cast(PUCALCULADO as double) AS PUCALCULADO FROM stock")
+            _oleDBCommand.CommandText = "SELECT CODSTO, DESCRI, cast(COSTO as double) AS COSTO, cast(PUCALCULADO as double) AS PUCALCULADO FROM stock"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)
@@ -99,13 +93,11 @@ Public Class DBF
     End Function
 
     Public Function GetProductosPrecios() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "listap_venta.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
             ' ULTIMO_CAMBIO is cast to text, so the column is String and holds the provider's text
             ' form of the value rather than a date.
-            _oleDBCommand.CommandText = String.Format("SELECT CODLISTA, CODSTO, PU, CODMON, cast(ULTIMO_CAMBIO as varchar(20)) as ULTIMO_CAMBIO FROM listap_venta")
+            _oleDBCommand.CommandText = "SELECT CODLISTA, CODSTO, PU, CODMON, cast(ULTIMO_CAMBIO as varchar(20)) as ULTIMO_CAMBIO FROM listap_venta"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)
@@ -116,12 +108,10 @@ Public Class DBF
     End Function
 
     Public Function GetProductosProveedores() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "AR001.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
             ' Only these six columns of AR001 are read.
-            _oleDBCommand.CommandText = String.Format("SELECT cod_arti, des0_arti, fuac_arti, pcoa_arti, ulp_arti, cap_arti FROM AR001")
+            _oleDBCommand.CommandText = "SELECT cod_arti, des0_arti, fuac_arti, pcoa_arti, ulp_arti, cap_arti FROM AR001"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)
@@ -132,11 +122,9 @@ Public Class DBF
     End Function
 
     Public Function GetLocalidades() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "localida.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
-            _oleDBCommand.CommandText = String.Format("SELECT * FROM localida")
+            _oleDBCommand.CommandText = "SELECT * FROM localida"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)
@@ -146,11 +134,9 @@ Public Class DBF
     End Function
 
     Public Function GetProvincias() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "provinci.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
-            _oleDBCommand.CommandText = String.Format("SELECT * FROM provinci")
+            _oleDBCommand.CommandText = "SELECT * FROM provinci"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)
@@ -160,11 +146,9 @@ Public Class DBF
     End Function
 
     Public Function GetEmpleados() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "vended.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
-            _oleDBCommand.CommandText = String.Format("SELECT * FROM vended")
+            _oleDBCommand.CommandText = "SELECT * FROM vended"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)
@@ -174,11 +158,9 @@ Public Class DBF
     End Function
 
     Public Function GetClientes() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "clientes.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
-            _oleDBCommand.CommandText = String.Format("SELECT * FROM clientes")
+            _oleDBCommand.CommandText = "SELECT * FROM clientes"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)
@@ -188,11 +170,9 @@ Public Class DBF
     End Function
 
     Public Function GetZonas() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "zonas.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
-            _oleDBCommand.CommandText = String.Format("SELECT * FROM zonas")
+            _oleDBCommand.CommandText = "SELECT * FROM zonas"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)
@@ -202,11 +182,9 @@ Public Class DBF
     End Function
 
     Public Function GetProveedores() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "proveedo.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
-            _oleDBCommand.CommandText = String.Format("SELECT * FROM proveedo")
+            _oleDBCommand.CommandText = "SELECT * FROM proveedo"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)
@@ -219,11 +197,9 @@ Public Class DBF
     ''' Price list names come from lista_nombre; the prices per product are in listap_venta.
     ''' </summary>
     Public Function GetListaPrecios() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "lista_nombre.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
-            _oleDBCommand.CommandText = String.Format("SELECT * FROM lista_nombre")
+            _oleDBCommand.CommandText = "SELECT * FROM lista_nombre"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)
@@ -236,11 +212,9 @@ Public Class DBF
     ''' Customer types come from rubrocomercial and are returned as "TiposClientes".
     ''' </summary>
     Public Function GetTiposClientes() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "rubrocomercial.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
-            _oleDBCommand.CommandText = String.Format("SELECT * FROM rubrocomercial")
+            _oleDBCommand.CommandText = "SELECT * FROM rubrocomercial"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)
@@ -253,11 +227,9 @@ Public Class DBF
     ''' stock_caracter is returned whole as table "ProductosMarcasRubros".
     ''' </summary>
     Public Function GetProductosMarcasRubros() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "stock_caracter.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
-            _oleDBCommand.CommandText = String.Format("SELECT * FROM stock_caracter")
+            _oleDBCommand.CommandText = "SELECT * FROM stock_caracter"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)
@@ -270,11 +242,9 @@ Public Class DBF
     ''' Carriers come from AR006 and are returned as "Transportes".
     ''' </summary>
     Public Function GetTransportes() As DataTable
-        Dim getShortName As String = GetShortPathName(Path.Combine(_carpeta, "AR006.DBF"))
-        Dim fileName As String = Path.GetFileName(getShortName)
         Using cnn As New OleDbConnection(_cadenaConexion)
             _oleDBCommand = cnn.CreateCommand()
-            _oleDBCommand.CommandText = String.Format("SELECT * FROM AR006")
+            _oleDBCommand.CommandText = "SELECT * FROM AR006"
             Dim da As New OleDbDataAdapter(_oleDBCommand)
             Dim dt As New DataTable()
             da.Fill(dt)

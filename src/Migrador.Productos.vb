@@ -24,7 +24,7 @@ Partial Public Class Migrador
         Dim NumeroRegistro As Integer = 0
         Dim IdRubro As Integer = 4
         Dim dr As SqlDataReader
-        Dim sqlIdRubro As String = ""
+        Dim sql As String = ""
 
         pgb.Maximum = Me.DSMigrador.Tables("Rubros").Rows.Count
         pgb.Minimum = 0
@@ -38,32 +38,32 @@ Partial Public Class Migrador
                 pgb.Value = NumeroRegistro
                 If Not String.IsNullOrEmpty(linea.Item("CODAGR").ToString.Trim) Then
                     IdRubro = Integer.Parse(linea.Item("CODAGR").ToString)
-                    sqlIdRubro = "SELECT COUNT(*) as registros from Rubros "
-                    sqlIdRubro = sqlIdRubro & " WHERE IdRubro = " & IdRubro & ""
-                    Sq = New SqlCommand(sqlIdRubro, CType(myConnection, SqlConnection), CType(myTransaction, SqlTransaction))
+                    sql = "SELECT COUNT(*) as registros from Rubros "
+                    sql = sql & " WHERE IdRubro = " & IdRubro & ""
+                    Sq = New SqlCommand(sql, myConnection, myTransaction)
                     dr = Sq.ExecuteReader
                     dr.Read()
-                    myExisteID = CBool(dr.GetValue(0) = 1)
+                    myExisteID = (dr.GetValue(0) = 1)
                     dr.Close()
                     dr = Nothing
                     Sq = Nothing
 
                     If myExisteID = False Then
-                        sqlIdRubro = Rubros_I(IdRubro, Strings.Left(linea.Item("NOMBRE").ToString.Trim().Replace("'", "´"), 60), "", 0, Decimal.Zero)
+                        sql = Rubros_I(IdRubro, Strings.Left(linea.Item("NOMBRE").ToString.Trim().Replace("'", "´"), 60), "", 0, Decimal.Zero)
                     Else
-                        sqlIdRubro = Rubros_U(IdRubro, Strings.Left(linea.Item("NOMBRE").ToString.Trim().Replace("'", "´"), 60))
+                        sql = Rubros_U(IdRubro, Strings.Left(linea.Item("NOMBRE").ToString.Trim().Replace("'", "´"), 60))
                     End If
-                    Execute(sqlIdRubro, CommandType.Text)
+                    Execute(sql, CommandType.Text)
                 End If
             Catch ex As Exception
                 Dim sw As StreamWriter
                 sw = My.Computer.FileSystem.OpenTextFileWriter("Migrador_Log.txt", True)
-                sw.WriteLine(sqlIdRubro)
+                sw.WriteLine(sql)
                 sw.WriteLine(ex.Message)
                 sw.Close()
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
                     RegistrosRubro = RegistrosRubro + 1
-                    If MessageBox.Show(ex.Message & vbCr & "---------------------------------" & vbCr & sqlIdRubro + " sigue?", Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
+                    If MessageBox.Show(ex.Message & vbCr & "---------------------------------" & vbCr & sql + " sigue?", Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
                 End If
             End Try
         Next linea
@@ -115,11 +115,11 @@ Partial Public Class Migrador
         Dim myIdProveedor As Integer = 0
         Dim sb As System.Text.StringBuilder
         Dim drSql As SqlDataReader
-        Dim sqlCodigoProducto As String = ""
+        Dim sql As String = ""
         Dim myIdProducto As String
 
-        sqlCodigoProducto = "SELECT COUNT(*) as registros from Sucursales"
-        Sq = New SqlCommand(sqlCodigoProducto, CType(myConnection, SqlConnection))
+        sql = "SELECT COUNT(*) as registros from Sucursales"
+        Sq = New SqlCommand(sql, myConnection)
         drSql = Sq.ExecuteReader
         drSql.Read()
         Dim CantSucursales As Integer = Integer.Parse(drSql.GetValue(0).ToString)
@@ -129,7 +129,6 @@ Partial Public Class Migrador
         pgb.Maximum = Me.DSMigrador.Tables("Productos").Rows.Count
         pgb.Minimum = 0
         pgb.Value = 0
-        sqlCodigoProducto = "SELECT COUNT(*) as registros from Sucursales"
 
         For Each linea As DataRow In Me.DSMigrador.Tables("Productos").Rows
             System.Windows.Forms.Application.DoEvents()
@@ -139,13 +138,13 @@ Partial Public Class Migrador
                 pgb.Value = NumeroRegistro
                 If Not String.IsNullOrEmpty(linea.Item("CODSTO").ToString.Trim) Then
                     myIdProducto = Strings.Left(linea.Item("CODSTO").ToString.Trim, 15)
-                    sqlCodigoProducto = "SELECT COUNT(*) as registros from Productos "
-                    sqlCodigoProducto = sqlCodigoProducto + " WHERE IdProducto = @IdProducto"
-                    Sq = New SqlCommand(sqlCodigoProducto, CType(myConnection, SqlConnection))
+                    sql = "SELECT COUNT(*) as registros from Productos "
+                    sql = sql + " WHERE IdProducto = @IdProducto"
+                    Sq = New SqlCommand(sql, myConnection)
                     Sq.Parameters.AddWithValue("@IdProducto", myIdProducto)
                     drSql = Sq.ExecuteReader
                     drSql.Read()
-                    myExisteID = CBool(drSql.GetValue(0) = 1)
+                    myExisteID = (drSql.GetValue(0) = 1)
                     drSql.Close()
                     drSql = Nothing
                     Sq = Nothing
@@ -158,31 +157,31 @@ Partial Public Class Migrador
                         Integer.TryParse(dr.Item("CODAGR").ToString, myIdRubro)
                     Next
                     If myExisteID = False Then
-                        sqlCodigoProducto = Productos_I(myIdProducto,
+                        sql = Productos_I(myIdProducto,
                                                 Strings.Left(linea.Item("DESCRI").ToString.Trim.Replace("'", "´"), 60),
                                                 Decimal.Zero, "", myIdMarca, 0, myIdRubro, myIdProveedor, 0, "IVA", 21, Decimal.Zero,
                                                 True, True, False, False, "", False, False, "", False, False, True, True, 1, False, False, False, "", "", "", "", 0, True, myStockInicialSet, Decimal.Zero, 0, "", "", True, False, False, False, "")
                     Else
-                        sqlCodigoProducto = Productos_U(myIdProducto,
+                        sql = Productos_U(myIdProducto,
                                                 myIdMarca,
                                                 myIdRubro, Strings.Left(linea.Item("DESCRI").ToString.Trim.Replace("'", "´"), 60))
                     End If
-                    Execute(sqlCodigoProducto, CommandType.Text)
+                    Execute(sql, CommandType.Text)
                     myPrecioCosto = Decimal.Round(linea.Item("COSTO"), 2)
                     myPrecioFinal = Decimal.Round(linea.Item("PUCALCULADO"), 2)
 
                     For idx As Integer = 1 To CantSucursales
                         If Not myExisteID Then
-                            sqlCodigoProducto = ProductosSucursales_I(myIdProducto, idx,
+                            sql = ProductosSucursales_I(myIdProducto, idx,
                                                                       0, myPrecioCosto,
                                                                   0, 0, 0, 0, "Admin")
                         Else
-                            sqlCodigoProducto = ProductosSucursales_U(myIdProducto, idx,
+                            sql = ProductosSucursales_U(myIdProducto, idx,
                                                                       0, myPrecioCosto,
                                                                   0, 0, 0, 0, "Admin")
                         End If
 
-                        Execute(sqlCodigoProducto, CommandType.Text)
+                        Execute(sql, CommandType.Text)
                         Dim filasPrecios() As DataRow = Me.DSMigrador.Tables("ProductosPrecios").Select(String.Format("CODSTO = '{0}'", myIdProducto))
                         For Each dr As DataRow In filasPrecios
                             myIdListaPrecios = Integer.Parse(dr.Item("CODLISTA").ToString)
@@ -193,22 +192,22 @@ Partial Public Class Migrador
                                 myFechaCambio = Date.Now
                             End If
 
-                            sqlCodigoProducto = String.Format("SELECT COUNT(*) as registros from ProductosSucursalesPrecios WHERE IdProducto = @IdProducto and idsucursal = {0} and idlistaprecios = {1}", idx, myIdListaPrecios)
-                            Sq = New SqlCommand(sqlCodigoProducto, CType(myConnection, SqlConnection))
+                            sql = String.Format("SELECT COUNT(*) as registros from ProductosSucursalesPrecios WHERE IdProducto = @IdProducto and idsucursal = {0} and idlistaprecios = {1}", idx, myIdListaPrecios)
+                            Sq = New SqlCommand(sql, myConnection)
                             Sq.Parameters.AddWithValue("@IdProducto", myIdProducto)
                             drSql = Sq.ExecuteReader
                             drSql.Read()
-                            myExistePrecio = CBool(drSql.GetValue(0) = 1)
+                            myExistePrecio = (drSql.GetValue(0) = 1)
                             drSql.Close()
                             drSql = Nothing
                             Sq = Nothing
 
                             If myExistePrecio = False Then
-                                sqlCodigoProducto = ProductosSucursalesPrecios_I(myIdProducto, idx, myIdListaPrecios, myPrecioFinal, myFechaCambio, "Admin")
+                                sql = ProductosSucursalesPrecios_I(myIdProducto, idx, myIdListaPrecios, myPrecioFinal, myFechaCambio, "Admin")
                             Else
-                                sqlCodigoProducto = ProductosSucursalesPrecios_U(myIdProducto, idx, myIdListaPrecios, myPrecioFinal, myFechaCambio, "Admin")
+                                sql = ProductosSucursalesPrecios_U(myIdProducto, idx, myIdListaPrecios, myPrecioFinal, myFechaCambio, "Admin")
                             End If
-                            Execute(sqlCodigoProducto, CommandType.Text)
+                            Execute(sql, CommandType.Text)
                         Next
 
                     Next
@@ -217,12 +216,12 @@ Partial Public Class Migrador
             Catch ex As Exception
                 Dim sw As StreamWriter
                 sw = My.Computer.FileSystem.OpenTextFileWriter("Migrador_Log.txt", True)
-                sw.WriteLine(sqlCodigoProducto)
+                sw.WriteLine(sql)
                 sw.WriteLine(ex.Message)
                 sw.Close()
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
                     RegistrosProductos = RegistrosProductos + 1
-                    If MessageBox.Show(ex.Message & Environment.NewLine & Environment.NewLine & "¿Desea continuar?" & Environment.NewLine & Environment.NewLine & "---------------------------------" & vbCr & sqlCodigoProducto, Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
+                    If MessageBox.Show(ex.Message & Environment.NewLine & Environment.NewLine & "¿Desea continuar?" & Environment.NewLine & Environment.NewLine & "---------------------------------" & vbCr & sql, Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
                 End If
             End Try
         Next linea
@@ -271,11 +270,11 @@ Partial Public Class Migrador
                 IdProveedor = Long.Parse(linea.Item("ULP_ARTI").ToString.Trim)
                 sql = "SELECT COUNT(*) as registros from ProductosProveedores "
                 sql = sql & " WHERE IdProveedor = " & IdProveedor.ToString & " AND IdProducto = @IdProducto"
-                Sq = New SqlCommand(sql, CType(myConnection, SqlConnection), CType(myTransaction, SqlTransaction))
+                Sq = New SqlCommand(sql, myConnection, myTransaction)
                 Sq.Parameters.AddWithValue("@IdProducto", IdProducto)
                 dr = Sq.ExecuteReader
                 dr.Read()
-                myExisteID = CBool(dr.GetValue(0) = 1)
+                myExisteID = (dr.GetValue(0) = 1)
                 dr.Close()
                 dr = Nothing
                 Sq = Nothing
@@ -326,7 +325,7 @@ Partial Public Class Migrador
 
         Dim myExisteID As Boolean
         Dim Sq As SqlCommand
-        Dim RegistrosProductos As Integer = 0
+        Dim RegistrosListas As Integer = 0
         Dim vResul As DialogResult
         Dim NuevoRegistro As Integer = 0
         Dim NumeroRegistro As Integer = 0
@@ -347,10 +346,10 @@ Partial Public Class Migrador
                 Id = Integer.Parse(linea.Item("CODLISTA").ToString.Trim)
                 sql = "SELECT COUNT(*) as registros from ListasDePrecios "
                 sql = sql & " WHERE IdListaPrecios = " & Id.ToString
-                Sq = New SqlCommand(sql, CType(myConnection, SqlConnection), CType(myTransaction, SqlTransaction))
+                Sq = New SqlCommand(sql, myConnection, myTransaction)
                 dr = Sq.ExecuteReader
                 dr.Read()
-                myExisteID = CBool(dr.GetValue(0) = 1)
+                myExisteID = (dr.GetValue(0) = 1)
                 dr.Close()
                 dr = Nothing
                 Sq = Nothing
@@ -368,18 +367,18 @@ Partial Public Class Migrador
                 sw.WriteLine(ex.Message)
                 sw.Close()
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
-                    RegistrosProductos = RegistrosProductos + 1
+                    RegistrosListas = RegistrosListas + 1
                     If MessageBox.Show(ex.Message & vbCr & "---------------------------------" & vbCr & sql + " sigue?", Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
                 End If
             End Try
         Next linea
         vResul = DialogResult.Yes
-        If RegistrosProductos > 0 Then
-            vResul = MessageBox.Show("No se migraron " + RegistrosProductos.ToString + " Listas de Precios. " & "Confirma la actualizacion ?", Me.Text, System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question)
+        If RegistrosListas > 0 Then
+            vResul = MessageBox.Show("No se migraron " + RegistrosListas.ToString + " Listas de Precios. " & "Confirma la actualizacion ?", Me.Text, System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question)
         End If
         If vResul = DialogResult.Yes Then
             myTransaction.Commit()
-            MessageBox.Show((NumeroRegistro - RegistrosProductos).ToString + " Listas de Precios fueron migrados con exito!!!!", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show((NumeroRegistro - RegistrosListas).ToString + " Listas de Precios fueron migrados con exito!!!!", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             pgb.Value = 0
         Else
             Throw New Exception("No se grabaron los registros")
@@ -399,7 +398,7 @@ Partial Public Class Migrador
 
         Dim myExisteID As Boolean
         Dim Sq As SqlCommand
-        Dim RegistrosProductos As Integer = 0
+        Dim RegistrosLocalidades As Integer = 0
         Dim vResul As DialogResult
         Dim NuevoRegistro As Integer = 0
         Dim NumeroRegistro As Integer = 0
@@ -430,10 +429,10 @@ Partial Public Class Migrador
                     Else
                         sql = "SELECT COUNT(*) as registros from Localidades "
                         sql = sql & " WHERE IdLocalidad = " & Id & ""
-                        Sq = New SqlCommand(sql, CType(myConnection, SqlConnection), CType(myTransaction, SqlTransaction))
+                        Sq = New SqlCommand(sql, myConnection, myTransaction)
                         dr = Sq.ExecuteReader
                         dr.Read()
-                        myExisteID = CBool(dr.GetValue(0) = 1)
+                        myExisteID = (dr.GetValue(0) = 1)
                         dr.Close()
                         dr = Nothing
                         Sq = Nothing
@@ -476,18 +475,18 @@ Partial Public Class Migrador
                 sw.WriteLine(ex.Message)
                 sw.Close()
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
-                    RegistrosProductos = RegistrosProductos + 1
+                    RegistrosLocalidades = RegistrosLocalidades + 1
                     If MessageBox.Show(ex.Message & vbCr & "---------------------------------" & vbCr & sql + " sigue?", Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then Exit For
                 End If
             End Try
         Next linea
         vResul = DialogResult.Yes
-        If RegistrosProductos > 0 Then
-            vResul = MessageBox.Show("No se migraron " + RegistrosProductos.ToString + " Localidades. " & "Confirma la actualizacion ?", Me.Text, System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question)
+        If RegistrosLocalidades > 0 Then
+            vResul = MessageBox.Show("No se migraron " + RegistrosLocalidades.ToString + " Localidades. " & "Confirma la actualizacion ?", Me.Text, System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question)
         End If
         If vResul = DialogResult.Yes Then
             myTransaction.Commit()
-            MessageBox.Show((NumeroRegistro - RegistrosProductos).ToString + " Localidades fueron migradas con exito!!!!", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show((NumeroRegistro - RegistrosLocalidades).ToString + " Localidades fueron migradas con exito!!!!", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             pgb.Value = 0
         Else
             Throw New Exception("No se grabaron los registros")

@@ -10,7 +10,7 @@ Partial Public Class Migrador
     Inherits System.Windows.Forms.Form
 
     Public Sub MigrarEmpleados()
-        Dim Ok As Boolean = False
+        Dim existe As Boolean = False
         CreateConnection()
         myConnection.Open()
         myTransaction = myConnection.BeginTransaction
@@ -48,11 +48,11 @@ Partial Public Class Migrador
                     SqlCommand = New SqlClient.SqlCommand(sSql, myConnection, myTransaction)
                     reader = SqlCommand.ExecuteReader()
                     reader.Read()
-                    Ok = (reader.GetValue(0) = 1)
+                    existe = (reader.GetValue(0) = 1)
                     reader.Close()
                     reader = Nothing
                     SqlCommand = Nothing
-                    If Not Ok Then
+                    If Not existe Then
                         sSql = Empleados_I("COD", CStr(codVen), Strings.Left(Fila!NOMBRE.ToString.Trim.Replace("'", "´"), 60), "", "", True, False, "")
                     End If
                     Execute(sSql, CommandType.Text)
@@ -92,7 +92,7 @@ Partial Public Class Migrador
 
 
     Public Sub MigrarClientes()
-        Dim Ok As Boolean = False
+        Dim existe As Boolean = False
         CreateConnection()
         myConnection.Open()
         myTransaction = myConnection.BeginTransaction
@@ -110,7 +110,7 @@ Partial Public Class Migrador
 
         Dim sSql As String = ""
 
-        Dim minIdCliente As Long = 0
+        Dim idCliente As Long = 0
         Dim IdTipoDoc As Integer = 0
         Dim CodVen As String
         Dim ControlId As Integer = 0
@@ -130,9 +130,9 @@ Partial Public Class Migrador
         SqlCommand = New SqlClient.SqlCommand(sSql, myConnection, myTransaction)
         reader = SqlCommand.ExecuteReader()
         reader.Read()
-        Ok = (reader.GetValue(0) = 1)
+        existe = (reader.GetValue(0) = 1)
         reader.Close()
-        If Not Ok Then
+        If Not existe Then
             sSql = Categorias_I(1, "General", 0D, 0, "")
             Execute(sSql, CommandType.Text)
         End If
@@ -142,11 +142,11 @@ Partial Public Class Migrador
         SqlCommand = New SqlClient.SqlCommand(sSql, myConnection, myTransaction)
         reader = SqlCommand.ExecuteReader()
         reader.Read()
-        Ok = (reader.GetValue(0) = 1)
+        existe = (reader.GetValue(0) = 1)
         reader.Close()
         reader = Nothing
         SqlCommand = Nothing
-        If Not Ok Then
+        If Not existe Then
             sSql = Empleados_I("COD", "1", "Empresa", "", "", True, False, "")
             Execute(sSql, CommandType.Text)
         End If
@@ -159,11 +159,11 @@ Partial Public Class Migrador
             SqlCommand.Parameters.AddWithValue("@idTipoCliente", Fila!TIPOCOMERCIO.ToString)
             reader = SqlCommand.ExecuteReader()
             reader.Read()
-            Ok = (reader.GetValue(0) = 1)
+            existe = (reader.GetValue(0) = 1)
             reader.Close()
             reader = Nothing
             SqlCommand = Nothing
-            If Not Ok Then
+            If Not existe Then
                 sSql = TiposClientes_I(CInt(Fila!TIPOCOMERCIO.ToString), Fila!DESCRI.ToString.Trim)
                 Execute(sSql, CommandType.Text)
             End If
@@ -177,11 +177,11 @@ Partial Public Class Migrador
             SqlCommand.Parameters.AddWithValue("@idZonaGeografica", Fila!DESCRI.ToString.Trim)
             reader = SqlCommand.ExecuteReader()
             reader.Read()
-            Ok = (reader.GetValue(0) = 1)
+            existe = (reader.GetValue(0) = 1)
             reader.Close()
             reader = Nothing
             SqlCommand = Nothing
-            If Not Ok Then
+            If Not existe Then
                 sSql = ZonaGeografica_I(Fila!DESCRI.ToString.Trim, Fila!DESCRI.ToString.Trim)
             Else
                 sSql = ZonaGeografica_U(Fila!DESCRI.ToString.Trim, Fila!DESCRI.ToString.Trim)
@@ -201,7 +201,7 @@ Partial Public Class Migrador
                 If Not String.IsNullOrEmpty(Fila!CODCLI.ToString.Trim) Then
 
                     Dim idLocalidad As Integer = 9999
-                    Dim listaPrecios As Decimal = 0.0
+                    Dim limiteCredito As Decimal = 0.0
                     Dim codBruto As Integer = 1
                     Dim IdCategoria As Integer = 0
 
@@ -225,11 +225,11 @@ Partial Public Class Migrador
                         SqlCommand = New SqlClient.SqlCommand(sSql, myConnection, myTransaction)
                         reader = SqlCommand.ExecuteReader()
                         reader.Read()
-                        Ok = (reader.GetValue(0) = 1)
+                        existe = (reader.GetValue(0) = 1)
                         reader.Close()
                         reader = Nothing
                         SqlCommand = Nothing
-                        If Not Ok Then
+                        If Not existe Then
                             sSql = Localidades_I(codLoc, "SF", "A Definir")
                             Execute(sSql, CommandType.Text)
                         End If
@@ -237,7 +237,7 @@ Partial Public Class Migrador
                     End If
                     TrackReg &= "Controlo CODLOC = " & codLoc.ToString
 
-                    If Not Int64.TryParse(Fila!CODCLI.ToString.Trim, minIdCliente) Then
+                    If Not Int64.TryParse(Fila!CODCLI.ToString.Trim, idCliente) Then
                         Continue For
                     End If
 
@@ -254,11 +254,11 @@ Partial Public Class Migrador
                     End If
 
                     sSql = "SELECT COUNT(*) as registros from Clientes "
-                    sSql = sSql & " WHERE IdCliente = " & minIdCliente.ToString
+                    sSql = sSql & " WHERE IdCliente = " & idCliente.ToString
                     SqlCommand = New SqlClient.SqlCommand(sSql, myConnection, myTransaction)
                     reader = SqlCommand.ExecuteReader()
                     reader.Read()
-                    Ok = (reader.GetValue(0) = 1)
+                    existe = (reader.GetValue(0) = 1)
                     reader.Close()
                     reader = Nothing
                     SqlCommand = Nothing
@@ -288,14 +288,14 @@ Partial Public Class Migrador
 
                     TrackReg &= "Controlo NOMBRECOMERCIAL = " & Fila!NOMBRECOMERCIAL.ToString
 
-                    Dim sEmail As String
+                    Dim sCelular As String
                     If DSMigrador.Tables("Clientes").Columns.Contains("CELULAR") Then
-                        sEmail = Strings.Left(Fila!CELULAR.ToString.Trim.Replace("'", "´"), 100)
+                        sCelular = Strings.Left(Fila!CELULAR.ToString.Trim.Replace("'", "´"), 100)
                     Else
-                        sEmail = ""
+                        sCelular = ""
                     End If
 
-                    Decimal.TryParse(Fila!LIMCRE.ToString, listaPrecios)
+                    Decimal.TryParse(Fila!LIMCRE.ToString, limiteCredito)
                     Integer.TryParse(Fila!CODBRU.ToString, codBruto)
                     If codBruto = 0 Then
                         codBruto = 1
@@ -312,8 +312,8 @@ Partial Public Class Migrador
                         codZon = "General"
                     End If
 
-                    If Not Ok Then
-                        sSql = Clientes_I(Int64.Parse(Fila!CODCLI.ToString), Int64.Parse(Fila!CODCLI.ToString), Strings.Left(Fila!NOMBRE.ToString.Trim.Replace("'", "´"), 100), Strings.Left(Fila!NOMBRECOMERCIAL.ToString.Trim.Replace("'", "´"), 100), Strings.Left(Fila!DIRECC.ToString.Trim.Replace("'", "´"), 100), codLoc, Strings.Left(Fila!TELEFO.ToString.Trim.Replace("'", "´"), 100), Date.Today, 0, Strings.Left(Fila!E_MAIL.ToString.Trim.Replace("'", "´"), 100), sEmail, "", "", "", "", codLoc, Date.Today, Date.Today, 0.0, 0, 1, IdTipoDoc, Strings.Left(Fila!CUIT.ToString.Trim.Replace("-", ""), 13), "COD", CodVen, "", IdCategoria, codZon, listaPrecios, 0, 0D, 0D, True, "", ControlId, 0, "", False, False, False, 0, 0, 0.0, 0.0, 0, 0, "", "", "", 0, codBruto)
+                    If Not existe Then
+                        sSql = Clientes_I(Int64.Parse(Fila!CODCLI.ToString), Int64.Parse(Fila!CODCLI.ToString), Strings.Left(Fila!NOMBRE.ToString.Trim.Replace("'", "´"), 100), Strings.Left(Fila!NOMBRECOMERCIAL.ToString.Trim.Replace("'", "´"), 100), Strings.Left(Fila!DIRECC.ToString.Trim.Replace("'", "´"), 100), codLoc, Strings.Left(Fila!TELEFO.ToString.Trim.Replace("'", "´"), 100), Date.Today, 0, Strings.Left(Fila!E_MAIL.ToString.Trim.Replace("'", "´"), 100), sCelular, "", "", "", "", codLoc, Date.Today, Date.Today, 0.0, 0, 1, IdTipoDoc, Strings.Left(Fila!CUIT.ToString.Trim.Replace("-", ""), 13), "COD", CodVen, "", IdCategoria, codZon, limiteCredito, 0, 0D, 0D, True, "", ControlId, 0, "", False, False, False, 0, 0, 0.0, 0.0, 0, 0, "", "", "", 0, codBruto)
                     Else
                         sSql = Clientes_U(
                             Int64.Parse(Fila!CODCLI.ToString), Int64.Parse(Fila!CODCLI.ToString),
@@ -325,7 +325,7 @@ Partial Public Class Migrador
                             Date.Today,
                             0,
                             Strings.Left(Fila!E_MAIL.ToString.Trim.Replace("'", "´"), 100),
-                            sEmail,
+                            sCelular,
                             "", "", "", "",
                             codLoc,
                             Date.Today,
@@ -337,7 +337,7 @@ Partial Public Class Migrador
                             Strings.Left(Fila!CUIT.ToString.Trim.Replace("-", ""), 13),
                             "COD", CodVen, "",
                             IdCategoria, codZon,
-                            listaPrecios, 0, 0D, 0D, True, "", ControlId, 0, "", False, False, False, 0, 0, 0.0, 0.0, 0, 0, "", "", "", 0, codBruto)
+                            limiteCredito, 0, 0D, 0D, True, "", ControlId, 0, "", False, False, False, 0, 0, 0.0, 0.0, 0, 0, "", "", "", 0, codBruto)
                     End If
                     Execute(sSql, CommandType.Text)
 

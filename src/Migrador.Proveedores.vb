@@ -2,10 +2,6 @@ Imports System.Windows.Forms
 Partial Public Class Migrador
     Inherits System.Windows.Forms.Form
 
-    'Conexiones y elementos de transacción contra SQL
-
-    'Transaccion
-
 #Region "Migrador de Proveedores"
     Public Sub MigrarProveedores()
         CreateConnection()
@@ -22,23 +18,21 @@ Partial Public Class Migrador
         Dim leer As SqlClient.SqlDataReader
 
         Dim cantidad_erroneos As Integer = 0
-        Dim contador As Integer = 0
         Dim linea As Integer = 0
         Dim iva As Integer
-        Dim provincia As String
         Dim codigo_postal As Integer = 0
         Dim localidad As Integer = 0
         Dim id As Long
-        Dim codigo As String = ""
+        Dim sql As String = ""
 
         id = 0
         pgb.Maximum = Me.DSMigrador.Tables("Proveedores").Rows.Count
         pgb.Minimum = 0
         pgb.Value = 0
 
-        codigo = "SELECT COUNT(*) as registros from CategoriasProveedores "
-        codigo = codigo & " WHERE IdCategoria = 1 "
-        mycom = New SqlClient.SqlCommand(codigo, myConnection, myTransaction)
+        sql = "SELECT COUNT(*) as registros from CategoriasProveedores "
+        sql = sql & " WHERE IdCategoria = 1 "
+        mycom = New SqlClient.SqlCommand(sql, myConnection, myTransaction)
         leer = mycom.ExecuteReader()
         leer.Read()
         existe = (leer.GetValue(0) = 1)
@@ -46,13 +40,13 @@ Partial Public Class Migrador
         leer = Nothing
         mycom = Nothing
         If Not existe Then
-            codigo = CategoriasProveedores_I(1, "General")
-            Execute(codigo, CommandType.Text)
+            sql = CategoriasProveedores_I(1, "General")
+            Execute(sql, CommandType.Text)
         End If
 
-        codigo = "SELECT COUNT(*) as registros from RubrosCompras "
-        codigo = codigo & " WHERE IdRubro = 1 "
-        mycom = New SqlClient.SqlCommand(codigo, myConnection, myTransaction)
+        sql = "SELECT COUNT(*) as registros from RubrosCompras "
+        sql = sql & " WHERE IdRubro = 1 "
+        mycom = New SqlClient.SqlCommand(sql, myConnection, myTransaction)
         leer = mycom.ExecuteReader()
         leer.Read()
         existe = (leer.GetValue(0) = 1)
@@ -60,8 +54,8 @@ Partial Public Class Migrador
         leer = Nothing
         mycom = Nothing
         If Not existe Then
-            codigo = RubrosCompras_I(1, "Mercadería")
-            Execute(codigo, CommandType.Text)
+            sql = RubrosCompras_I(1, "Mercadería")
+            Execute(sql, CommandType.Text)
         End If
 
         For Each fila As DataRow In Me.DSMigrador.Tables("Proveedores").Rows
@@ -72,7 +66,7 @@ Partial Public Class Migrador
 
                 If Not String.IsNullOrEmpty(fila.Item("CODPRO").ToString.Trim) Then
                     Select Case True
-                        'Si el campo esta vacio, le doy el codigo del consumidor final
+                        'Si el campo esta vacio, le doy el sql del consumidor final
                         Case String.IsNullOrEmpty(fila.Item("CODPRO").ToString.Trim)
                             fila.Item("CODPRO") = 2000
                         Case fila.Item("CODPRO").ToString = 0
@@ -80,9 +74,9 @@ Partial Public Class Migrador
                     End Select
 
                     id = Long.Parse(fila.Item("CODPRO").ToString.Trim)
-                    codigo = "SELECT COUNT(*) as registros from Proveedores "
-                    codigo = codigo & " WHERE IdProveedor = " & id.ToString
-                    mycom = New SqlClient.SqlCommand(codigo, myConnection, myTransaction)
+                    sql = "SELECT COUNT(*) as registros from Proveedores "
+                    sql = sql & " WHERE IdProveedor = " & id.ToString
+                    mycom = New SqlClient.SqlCommand(sql, myConnection, myTransaction)
                     leer = mycom.ExecuteReader()
                     leer.Read()
                     existe = (leer.GetValue(0) = 1)
@@ -111,10 +105,10 @@ Partial Public Class Migrador
                     Integer.TryParse(fila.Item("CODLOC").ToString, localidad)
 
                     codigo_postal = 0
-                    Dim folasselect As DataRow()
-                    folasselect = Me.DSMigrador.Tables("Localidades").Select(String.Format("CODLOC = '{0}'", localidad))
-                    If folasselect.Length > 0 Then
-                        For Each FilaLoc As DataRow In folasselect
+                    Dim filasLocalidad As DataRow()
+                    filasLocalidad = Me.DSMigrador.Tables("Localidades").Select(String.Format("CODLOC = '{0}'", localidad))
+                    If filasLocalidad.Length > 0 Then
+                        For Each FilaLoc As DataRow In filasLocalidad
                             Integer.TryParse(FilaLoc.Item("CODPOS").ToString, codigo_postal)
                             Exit For
                         Next
@@ -122,24 +116,24 @@ Partial Public Class Migrador
                     If codigo_postal = 0 Then codigo_postal = 9999
 
                     If Not existe Then
-                        codigo = Proveedores_I(Long.Parse(fila.Item("CODPRO").ToString), Long.Parse(fila.Item("CODPRO").ToString), "", 0, Strings.Left(fila.Item("NOMBRE").ToString.Trim.Replace("'", "´"), 100), fila.Item("DOMICI").ToString.Replace("'", "´"), codigo_postal, fila.Item("CUIT").ToString.Trim.Replace("-", "").Replace("'", "´"), fila.Item("TELEFO").ToString.Replace("'", "´"), fila.Item("CELULAR").ToString.Replace("'", "´"), iva, "", fila.Item("E_MAIL").ToString.Replace("'", "´"), "", 1, 1, 1, True, False, 0, "", 0, 1, False, Strings.Left(fila.Item("RAZONSOCIAL").ToString.Trim.Replace("'", "´"), 100))
+                        sql = Proveedores_I(Long.Parse(fila.Item("CODPRO").ToString), Long.Parse(fila.Item("CODPRO").ToString), "", 0, Strings.Left(fila.Item("NOMBRE").ToString.Trim.Replace("'", "´"), 100), fila.Item("DOMICI").ToString.Replace("'", "´"), codigo_postal, fila.Item("CUIT").ToString.Trim.Replace("-", "").Replace("'", "´"), fila.Item("TELEFO").ToString.Replace("'", "´"), fila.Item("CELULAR").ToString.Replace("'", "´"), iva, "", fila.Item("E_MAIL").ToString.Replace("'", "´"), "", 1, 1, 1, True, False, 0, "", 0, 1, False, Strings.Left(fila.Item("RAZONSOCIAL").ToString.Trim.Replace("'", "´"), 100))
                     Else
-                        codigo = Proveedores_U(Long.Parse(fila.Item("CODPRO").ToString), Long.Parse(fila.Item("CODPRO").ToString), "", 0, Strings.Left(fila.Item("NOMBRE").ToString.Trim.Replace("'", "´"), 100), fila.Item("DOMICI").ToString.Replace("'", "´"), codigo_postal, fila.Item("CUIT").ToString.Trim.Replace("-", "").Replace("'", "´"), fila.Item("TELEFO").ToString.Replace("'", "´"), fila.Item("CELULAR").ToString.Replace("'", "´"), iva, "", fila.Item("E_MAIL").ToString.Replace("'", "´"), "", 1, 1, 1, True, False, 0, "", 0, 1, False, Strings.Left(fila.Item("RAZONSOCIAL").ToString.Trim.Replace("'", "´"), 100))
+                        sql = Proveedores_U(Long.Parse(fila.Item("CODPRO").ToString), Long.Parse(fila.Item("CODPRO").ToString), "", 0, Strings.Left(fila.Item("NOMBRE").ToString.Trim.Replace("'", "´"), 100), fila.Item("DOMICI").ToString.Replace("'", "´"), codigo_postal, fila.Item("CUIT").ToString.Trim.Replace("-", "").Replace("'", "´"), fila.Item("TELEFO").ToString.Replace("'", "´"), fila.Item("CELULAR").ToString.Replace("'", "´"), iva, "", fila.Item("E_MAIL").ToString.Replace("'", "´"), "", 1, 1, 1, True, False, 0, "", 0, 1, False, Strings.Left(fila.Item("RAZONSOCIAL").ToString.Trim.Replace("'", "´"), 100))
                     End If
-                    Execute(codigo, CommandType.Text)
+                    Execute(sql, CommandType.Text)
                 End If
 
             Catch ex As Exception
                 Dim file As System.IO.StreamWriter
                 file = My.Computer.FileSystem.OpenTextFileWriter("Migrador_Log.txt", True)
-                file.WriteLine(codigo)
+                file.WriteLine(sql)
                 file.WriteLine(ex.Message)
                 file.Close()
 
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
                     cantidad_erroneos = cantidad_erroneos + 1
                     If MessageBox.Show(ex.Message & _
-                                      vbCr & "---------------------------------" & vbCr & codigo & " sigue?", _
+                                      vbCr & "---------------------------------" & vbCr & sql & " sigue?", _
                                       Me.Text, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then
                         Exit For
                     End If
@@ -178,12 +172,11 @@ Partial Public Class Migrador
         Dim mycom As SqlClient.SqlCommand
         'Variables de trabajo
         Dim cantidad_erroneos As Integer = 0
-        Dim contador As Integer = 0
         Dim linea As Integer = 0
 
         Dim resultado As DialogResult
         Dim leer As SqlClient.SqlDataReader
-        Dim codigo As String = ""
+        Dim sql As String = ""
 
         Dim id As Integer
 
@@ -199,15 +192,15 @@ Partial Public Class Migrador
                 pgb.Value = linea
 
                 Select Case True
-                    'Si el campo esta vacio, le doy el codigo del consumidor final
+                    'Si el campo esta vacio, le doy el sql del consumidor final
                     Case String.IsNullOrEmpty(fila.Item("CP_TRA").ToString.Trim)
                         fila.Item("CP_TRA") = 2000
                     Case fila.Item("CP_TRA").ToString = 0
                         fila.Item("CP_TRA") = 2000
                     Case Else
-                        codigo = "SELECT COUNT(*) as registros FROM Localidades"
-                        codigo = codigo & " WHERE IdLocalidad = @IdLocalidad"
-                        mycom = New SqlClient.SqlCommand(codigo, myConnection, myTransaction)
+                        sql = "SELECT COUNT(*) as registros FROM Localidades"
+                        sql = sql & " WHERE IdLocalidad = @IdLocalidad"
+                        mycom = New SqlClient.SqlCommand(sql, myConnection, myTransaction)
                         mycom.Parameters.AddWithValue("@IdLocalidad", CDbl(fila.Item("CP_TRA").ToString))
                         leer = mycom.ExecuteReader()
                         leer.Read()
@@ -216,17 +209,17 @@ Partial Public Class Migrador
                         leer = Nothing
                         mycom = Nothing
                         If Not existe Then
-                            codigo = Localidades_I(CInt(fila.Item("CP_TRA").ToString), "SF", "A Definir")
-                            Execute(codigo, CommandType.Text)
+                            sql = Localidades_I(CInt(fila.Item("CP_TRA").ToString), "SF", "A Definir")
+                            Execute(sql, CommandType.Text)
                         End If
 
                 End Select
 
                 id = id + 1
 
-                codigo = "SELECT COUNT(*) as registros FROM Transportistas"
-                codigo = codigo & " WHERE IdTransportista = " & id.ToString
-                mycom = New SqlClient.SqlCommand(codigo, myConnection, myTransaction)
+                sql = "SELECT COUNT(*) as registros FROM Transportistas"
+                sql = sql & " WHERE IdTransportista = " & id.ToString
+                mycom = New SqlClient.SqlCommand(sql, myConnection, myTransaction)
                 leer = mycom.ExecuteReader()
                 leer.Read()
                 existe = (leer.GetValue(0) = 1)
@@ -235,23 +228,23 @@ Partial Public Class Migrador
                 mycom = Nothing
 
                 If Not existe Then
-                    codigo = Transportistas_I(id, fila.Item("NOM_TRA").ToString.Replace("'", "´"), fila.Item("DOM_TRA").ToString.Replace("'", "´"), Integer.Parse(fila.Item("CP_TRA").ToString), "", fila.Item("TE_TRA").ToString.Replace("'", "´"), 2, "")
+                    sql = Transportistas_I(id, fila.Item("NOM_TRA").ToString.Replace("'", "´"), fila.Item("DOM_TRA").ToString.Replace("'", "´"), Integer.Parse(fila.Item("CP_TRA").ToString), "", fila.Item("TE_TRA").ToString.Replace("'", "´"), 2, "")
                 Else
-                    codigo = Transportistas_U(id, fila.Item("NOM_TRA").ToString.Replace("'", "´"), fila.Item("DOM_TRA").ToString.Replace("'", "´"), Integer.Parse(fila.Item("CP_TRA").ToString), "", fila.Item("TE_TRA").ToString.Replace("'", "´"), 2, "")
+                    sql = Transportistas_U(id, fila.Item("NOM_TRA").ToString.Replace("'", "´"), fila.Item("DOM_TRA").ToString.Replace("'", "´"), Integer.Parse(fila.Item("CP_TRA").ToString), "", fila.Item("TE_TRA").ToString.Replace("'", "´"), 2, "")
                 End If
-                Execute(codigo, CommandType.Text)
+                Execute(sql, CommandType.Text)
 
             Catch ex As Exception
                 Dim file As System.IO.StreamWriter
                 file = My.Computer.FileSystem.OpenTextFileWriter("Migrador_Log.txt", True)
-                file.WriteLine(codigo)
+                file.WriteLine(sql)
                 file.WriteLine(ex.Message)
                 file.Close()
 
                 If Not ex.Message.Contains("Infracción de la restricción PRIMARY KEY") Then
                     cantidad_erroneos = cantidad_erroneos + 1
                     If MessageBox.Show(ex.Message & _
-                                       vbCr & "---------------------------------" & vbCr & codigo & " sigue?", _
+                                       vbCr & "---------------------------------" & vbCr & sql & " sigue?", _
                                        Me.Text, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then
                         Exit For
                     End If

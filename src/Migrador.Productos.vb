@@ -20,9 +20,8 @@ Partial Public Class Migrador
         Dim Sq As SqlCommand
         Dim RegistrosRubro As Integer = 0
         Dim vResul As DialogResult
-        Dim NuevoRegistro As Integer = 0
         Dim NumeroRegistro As Integer = 0
-        Dim IdRubro As Integer = 4
+        Dim IdRubro As Integer = 0
         Dim dr As SqlDataReader
         Dim sql As String = ""
 
@@ -107,7 +106,6 @@ Partial Public Class Migrador
         Dim RegistrosProductos As Integer = 0
         Dim myStockInicialSet As Integer = 1
         Dim vResul As DialogResult
-        Dim NuevoRegistro As Integer = 0
         Dim NumeroRegistro As Integer = 0
         Dim myIdListaPrecios As Integer
         Dim myIdMarca As Integer
@@ -249,7 +247,6 @@ Partial Public Class Migrador
         Dim Sq As SqlCommand
         Dim RegistrosMigrar As Integer = 0
         Dim vResul As DialogResult
-        Dim NuevoRegistro As Integer = 0
         Dim NumeroRegistro As Integer = 0
         Dim dr As SqlDataReader
         Dim sql As String = ""
@@ -327,7 +324,6 @@ Partial Public Class Migrador
         Dim Sq As SqlCommand
         Dim RegistrosListas As Integer = 0
         Dim vResul As DialogResult
-        Dim NuevoRegistro As Integer = 0
         Dim NumeroRegistro As Integer = 0
         Dim Id As Integer
         Dim dr As SqlDataReader
@@ -400,7 +396,6 @@ Partial Public Class Migrador
         Dim Sq As SqlCommand
         Dim RegistrosLocalidades As Integer = 0
         Dim vResul As DialogResult
-        Dim NuevoRegistro As Integer = 0
         Dim NumeroRegistro As Integer = 0
         Dim Nombre As String
         Dim dr2() As DataRow
